@@ -1,0 +1,69 @@
+Imports Microsoft.Office.Interop
+
+''' <summary>
+''' Combo box field bound to the combo field type's mDV2 view. SetContent is empty, so no value is
+''' loaded from the XML here.
+''' </summary>
+Friend Class clsShapeFieldCombobox
+	Inherits clsShapeField
+
+	Friend WithEvents FieldControl As clsUserMainCombobox
+    ''' <summary>
+    ''' Assigning a clsShapeTypeField of any other kind fails with an invalid cast in the
+    ''' constructor.
+    ''' </summary>
+    Friend oShapeTypeField As clsShapeTypeFieldComboBox
+
+	Public Sub New(ByRef Shape As clsShape, ByRef ShapeTypeField As clsShapeTypeField)
+        oShape = Shape
+        oShapeTypeField = ShapeTypeField
+        If oShapeTypeField Is Nothing Then
+            oShape.oDoc.oProject.oLORMEFENApp.Show_Debugging_Message(enmDebugMessageType.Errors, "Shapefield ohne Shapetype!", "")
+        End If
+
+    End Sub
+
+
+    Friend Overrides Sub SetControl()
+		' A new control is created on every call, so DisposeControl must run before SetControl is
+		' called again.
+		FieldControl = New clsUserMainCombobox
+
+		FieldControl.Top = oShape.intControlPosition
+		FieldControl.Caption = oShapeTypeField.Caption.strCaptText
+		Dim cmb As ComboBox = FieldControl.ComboBox
+		cmb.DataSource = oShapeTypeField.mDV2
+		' The third column (index 2) of mDT2 supplies the displayed text.
+		cmb.DisplayMember = oShapeTypeField.mDT2.Columns(2).ColumnName
+		' Must run before the width calculation, because it sets Left.
+		SetControlSettings()
+		FieldControl.Width = oShape.oDoc.oAddonMainForm.tscMainContainer.ContentPanel.Width - FieldControl.Left - oShape.oDoc.oProject.oAppSettings.intMarginRight
+		FieldControl.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
+		oShape.oDoc.oAddonMainForm.tscMainContainer.ContentPanel.Controls.Add(FieldControl)
+
+		oShape.intControlPosition = FieldControl.Top + FieldControl.Height + oShape.oDoc.oProject.oAppSettings.intSpan
+	End Sub
+
+
+    Friend Overrides Sub SetControlSettings()
+        If Not FieldControl Is Nothing Then
+            With FieldControl
+                .Left = oShape.oDoc.oProject.oAppSettings.intMarginLeft
+                .Height = oShapeTypeField.intHeight
+                .CaptionPos = oShapeTypeField.Caption.CaptionPos
+                .BorderColor = oShape.oDoc.oProject.oAppSettings.colBorderColor
+            End With
+        End If
+    End Sub
+
+    Friend Overrides Sub SetContent()
+    End Sub
+
+    Friend Overrides Sub DisposeControl()
+        If Not FieldControl Is Nothing Then
+            FieldControl.Dispose()
+            FieldControl = Nothing
+        End If
+    End Sub
+
+End Class

@@ -1,0 +1,54 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class clsUserHeader
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.lblText = New System.Windows.Forms.Label()
+        Me.SuspendLayout()
+        '
+        'lblText
+        '
+        Me.lblText.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblText.AutoEllipsis = True
+        Me.lblText.BackColor = System.Drawing.Color.Transparent
+        Me.lblText.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblText.ForeColor = System.Drawing.Color.SteelBlue
+        Me.lblText.Location = New System.Drawing.Point(4, 0)
+        Me.lblText.Name = "lblText"
+        Me.lblText.Size = New System.Drawing.Size(236, 16)
+        Me.lblText.TabIndex = 23
+        Me.lblText.Text = "Seite: Zeichenblatt-3"
+        Me.lblText.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'clsUserHeader
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.lblText)
+        Me.Name = "clsUserHeader"
+        Me.Size = New System.Drawing.Size(240, 18)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents lblText As System.Windows.Forms.Label
+
+End Class

@@ -1,0 +1,58 @@
+Imports Visio = Microsoft.Office.Interop.Visio
+
+''' <summary>
+''' This oForm shadows the base field. Base members that read oForm do not see this form.
+''' </summary>
+Public Class clsVfrm_Translation
+    Inherits clsVfrm_Master
+
+    'has an instance of a form that will 
+    'manage the creation, opening and closing of a form in a Visio Window
+    Friend oForm As frm_Translation
+    '----------
+    'Constructor
+    Friend Sub New(ByRef vwinMainWindow As Visio.Window, ByRef Doc As clsDocument)
+        ' The base constructor calls the overridden Initialize before this constructor body runs.
+        MyBase.New(vwinMainWindow, Doc)
+    End Sub
+    ''' <summary>
+    ''' oObject is forwarded unchanged. When it is Nothing, Nothing is forwarded.
+    ''' </summary>
+    Friend Sub ActivateShapeField(Optional ByRef oObject As Object = Nothing)
+        Call oForm.ActivateShapeField(oObject)
+    End Sub
+    Friend Overrides Sub Initialize()
+        ' No height is set, so the window uses the base default of 150.
+        Call MyBase.Initialize()
+        ' Needs the form and window that MyBase.Initialize creates.
+        Call Me.Localize()
+    End Sub
+
+    Friend Overrides Sub Localize()
+        Call oForm.Localize()
+        Me.ovWin.Caption = oForm.Text
+    End Sub
+
+
+    Friend Overrides Sub CreateNewFormInWindow()
+        If Not ovWin Is Nothing Then
+            'Instanciate the form
+            oForm = New frm_Translation(oDoc)
+            'load the form in the created window
+            Me.LoadForm(oForm, ovWin.WindowHandle32)
+            Me.ShowForm(oForm)
+
+            Dim left As Integer
+            Dim top As Integer
+            Dim right As Integer
+            Dim bottom As Integer
+            ' Only right and bottom are used, as width and height.
+            Me.ovWin.GetWindowRect(left, top, right, bottom)
+            oForm.Width = right
+            oForm.Height = bottom
+        Else
+            MessageBox.Show("Unable to create Form in Window")
+        End If
+    End Sub
+
+End Class
