@@ -13,7 +13,7 @@ Public Class clsCalreRo
     Private WithEvents _WebClient As WebClient
     Private _blnAllFilesProceeded As Boolean = False
     Friend _BuildURLs As New Collection
-    Private frmUpdateDialog
+    Private frmUpdateDialog As New frmUpdateDialog
 
     Public Event LORMEFENDownloadProgressChanged(sender As Object, e As System.Net.DownloadProgressChangedEventArgs)
     Public Event LORMEFENDownloadComplete(sender As Object, success As Boolean)

@@ -555,9 +555,9 @@ Friend Class clsReportItem
         Private Function ValueOfObject(ByVal oObject As Object, ByVal strSortFieldName As String, ByVal strPositionOfEmpty As String) As String
             Try
                 If TypeOf oObject Is clsReportItem.clsReportPageItem Then
-                    Return CType(CType(oObject, clsReportItem)._oObject, clsPage).Item(strSortFieldName)
+                    Return CType(CType(oObject, clsReportItem)._oObject, clsPage).strReportSortValue(strSortFieldName)
                 ElseIf TypeOf oObject Is clsReportItem.clsReportShapeItem Then
-                    Return CType(CType(oObject, clsReportItem)._oObject, clsShape).Item(strSortFieldName)
+                    Return CType(CType(oObject, clsReportItem)._oObject, clsShape).strReportSortValue(strSortFieldName)
                 ElseIf TypeOf oObject Is clsReportItem.clsReportEmptyItem Then
                     ' Placeholders get fixed keys so they sort together. Under text comparison "1"
                     ' puts them before values starting with letters, and "ZZZZZZZ" puts them after

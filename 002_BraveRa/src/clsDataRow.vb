@@ -17,9 +17,9 @@ Friend Class clsDataRow
 		oDataRows = RowCollection
 	End Sub
 
-    Friend ReadOnly Property DataFields(strFieldname As String) As clsDataRowField
+    Default Friend ReadOnly Property DataFields(strFieldname As String) As clsDataRowField
         Get
-            DataFields = oDataFields.Item(strFieldname)
+            DataFields = oDataFields.Field(strFieldname)
         End Get
     End Property
 

@@ -1,5 +1,9 @@
 Friend Class clsEditableDataRows : Inherits clsDataRows
     Friend oShapeField As clsShapeFieldEditableGrid
+    Friend Sub New(ByRef ShapeField As clsShapeFieldEditableGrid)
+        MyBase.New(ShapeField)
+        oShapeField = ShapeField
+    End Sub
     Friend Overrides Sub InitRows(nxmlFieldNode As Xml.XmlNode)
         For Each xnoAction As Xml.XmlNode In nxmlFieldNode.ChildNodes
             If xnoAction.NodeType = Xml.XmlNodeType.Element Then

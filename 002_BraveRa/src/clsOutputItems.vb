@@ -660,7 +660,7 @@ Public Class clsOutputItems
                     If TypeOf _oRowItem Is clsEditableDataRow Then
                         ' Editable rows are written in the import target language, while the other
                         ' row type takes the value directly. Any failure leaves the row unchanged.
-                        CType(_oRowItem, clsEditableDataRow)(strFieldName).Value(_oReport.strImportTargetLanguage) = Value
+                        CType(_oRowItem, clsEditableDataRow)(strFieldName).ValueOfLang(_oReport.strImportTargetLanguage) = Value
                     ElseIf TypeOf _oRowItem Is clsSelEditableDataRow Then
                         CType(_oRowItem, clsSelEditableDataRow)(strFieldName).Value = Value
                     End If

@@ -169,7 +169,7 @@ Friend Class clsPages
     End Sub
 
     ''' <summary>
-    ''' Any filter other than All limits the run to the active page. A Nothing ShapeType is passed
+    ''' Any filter other than AllPages limits the run to the active page. A Nothing ShapeType is passed
     ''' on unchanged.
     ''' </summary>
     Friend Sub AlignGrid(Pages As modAppSettings.enmPageFilter,
@@ -177,7 +177,7 @@ Friend Class clsPages
 
         'aligns all shapes for all shapetypes at the grid
         For Each oPage As clsPage In Values
-            If Pages = modAppSettings.enmPageFilter.All Then
+            If Pages = modAppSettings.enmPageFilter.AllPages Then
                 oPage.AlignGrid(ShapeType)
             ElseIf oPage Is oDoc.oActivePage Then
                 oPage.AlignGrid(ShapeType)

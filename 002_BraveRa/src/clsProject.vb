@@ -332,7 +332,7 @@ Public Class clsProject
                     Me.Add(intShapeKey, oShape)
                     intLastSelectedIndex = Me.intEntries - 1
                 Else
-                    Debug.Print(vbTab & vbTab & oShape.shpMaster.Name)
+                    Debug.Print(vbTab & vbTab & oShape.shaVisShape.Name)
                 End If
             End If
         End Sub

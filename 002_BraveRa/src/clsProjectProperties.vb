@@ -1,4 +1,5 @@
 Imports System.Xml
+Imports Microsoft.Office.Interop.Visio
 
 ''' <summary>
 ''' Project settings are kept as one XML document in a hidden row of the drawing's document sheet.

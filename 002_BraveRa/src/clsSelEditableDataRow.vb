@@ -1,5 +1,9 @@
 Friend Class clsSelEditableDataRow : Inherits clsDataRow
     Friend oRowCollection As clsSelEditableDataRows
+    Friend Sub New(ByVal UniqueID As String, ByRef RowCollection As clsSelEditableDataRows)
+        MyBase.New(UniqueID, RowCollection)
+        oRowCollection = RowCollection
+    End Sub
     Friend Property blnIsSelected As Boolean
         Get
             Try

@@ -1,5 +1,9 @@
 Friend Class clsSelEditableDataRows : Inherits clsDataRows
     Friend oShapeField As clsShapeFieldSelEditableGrid
+    Friend Sub New(ByRef ShapeField As clsShapeFieldSelEditableGrid)
+        MyBase.New(ShapeField)
+        oShapeField = ShapeField
+    End Sub
     Friend Overrides Sub InitRows(nxmlFieldNode As Xml.XmlNode)
         For Each xnoAction As Xml.XmlNode In nxmlFieldNode.ChildNodes
             Dim strUID As String = xnoAction.Name

@@ -27,6 +27,21 @@ Friend Class clsShape
     Friend colChangedShapes As clsChangedShapes
 
     ''' <summary>
+    ''' The shape type must be known before the fields are built from it.
+    ''' </summary>
+    Friend Sub New(ByRef visShape As Visio.Shape, ByRef Page As clsPage)
+        shaVisShape = visShape
+        oPage = Page
+        oDoc = Page.oDoc
+        ID = visShape.ID
+        oShapetype = oDoc.oProject.oAppSettings.colLORMEFENShapeTypes.GetShapeType(GetShapeProperties(visShape).strShapeType)
+        colShapeFields = New clsShapeFields(Me)
+        colChildShapes = New clsChildShapes(Me)
+        colChangedShapes = New clsChangedShapes
+        timSRDelay = New Timer With {.Interval = 500}
+    End Sub
+
+    ''' <summary>
     ''' Liefert die SW-interne ID des Shapes in der Form &lt;ParentPage-ID.ShapeID&gt;
     ''' </summary>
     ''' <value>String</value>

@@ -152,7 +152,7 @@ Friend Class clsShapeFieldSelEditableGrid
                     Try
                         For Each oClm In DirectCast(oMFD.oShapeTypeField, clsShapeTypeFieldEditableGrid).colColumns.Values
                             intClmPos += 1
-                            FieldControl.DataGrid1.Item(oClm.strColumnName, intRow).Value = oDataRow.DataColumns(oClm.strColumnName).Value
+                            FieldControl.DataGrid1.Item(oClm.strColumnName, intRow).Value = oDataRow.DataFields(oClm.strColumnName).Value
                         Next oClm
                     Catch
                     End Try
@@ -227,7 +227,7 @@ Friend Class clsShapeFieldSelEditableGrid
         If oCell.ColumnIndex > 2 Then
             Dim strID As String = CStr(FieldControl.DataGrid1.Item(FieldControl.intUniqueIdColumnIndex, oCell.RowIndex).Value)
             Dim oRow As clsEditableDataRow = DirectCast(DirectCast(MasterField, clsShapeFieldEditableGrid).DataRows.Item(strID), clsEditableDataRow)
-            oRow.DataColumns(oTargetColumn.Name).Value = CStr(oCell.Value)
+            oRow.DataFields(oTargetColumn.Name).Value = CStr(oCell.Value)
             oShape.colChangedShapes.AddShape(MasterField.oShape)
             oShape.colChangedShapes.AddShape(oShape)
         End If
@@ -286,7 +286,7 @@ Friend Class clsShapeFieldSelEditableGrid
                                 If intZ >= 1 Then
                                     strValue += System.Environment.NewLine
                                 End If
-                                strValue += oDataRow.DataColumns(oClm.strColumnName).Value
+                                strValue += oDataRow.DataFields(oClm.strColumnName).Value
                             End If
                         Next oClm
                         intZ += 1
@@ -343,7 +343,7 @@ Friend Class clsShapeFieldSelEditableGrid
             If oCell.ColumnIndex > 1 Then
                 Dim strID As String = CStr(FieldControl.DataGrid1.Item(FieldControl.intUniqueIdColumnIndex, oCell.RowIndex).Value)
                 Dim oRow As clsEditableDataRow = DirectCast(DirectCast(MasterField, clsShapeFieldEditableGrid).DataRows.Item(strID), clsEditableDataRow)
-                oShape.oDoc.oAddonMainForm.oActiveFieldObject = oRow.DataColumns(oTargetColumn.Name)
+                oShape.oDoc.oAddonMainForm.oActiveFieldObject = oRow.DataFields(oTargetColumn.Name)
             End If
 
         Catch ex As Exception

@@ -105,7 +105,7 @@ Public Class frm_Renumber
                         ' When several shapes are selected, the type of the last one in the
                         ' selection is the one that stays selected.
                         For Each oShape As Microsoft.Office.Interop.Visio.Shape In oProject.oActiveDocument.oVisioWin.Selection
-                            Dim oProps As clsShapeProperties
+                            Dim oProps As VisShapeProps
                             oProps = GetShapeProperties(oShape)
                             cmbShapetypes.SelectedItem = GetShapeCaption(oProps.strShapeType)
                         Next

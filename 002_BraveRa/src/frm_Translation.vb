@@ -90,7 +90,7 @@ Public Class frm_Translation
 							
 						Else
 							
-                            SetField(enmCase.TranslatedField, oRField(ucmbProgramLanguage.SelectedLangTag))
+                            SetField(enmCase.TranslatedField, oRField.ValueOfLang(ucmbProgramLanguage.SelectedLangTag))
 							
 						End If
 					End If

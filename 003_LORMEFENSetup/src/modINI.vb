@@ -54,7 +54,7 @@ Module modINI
         ' lRet is the number of characters copied. 0 means nothing was copied, so an empty string
         ' is returned instead of the space-filled buffer.
         If lRet > 0 Then
-            ReadIniString = Replace(RTrim(sTmp), "%cr", vbCrLf)
+            ReadIniString = Replace(Left(sTmp, lRet), "%cr", vbCrLf)
         Else
             ReadIniString = ""
         End If
