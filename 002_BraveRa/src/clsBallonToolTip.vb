@@ -3,24 +3,25 @@
 ''' so it also works where no Win32 tooltip window exists.
 ''' </summary>
 Public Class clsBallonToolTip
+    ''' <summary>
+    ''' 0, the default, is the plain rectangular tip.
+    ''' </summary>
     Public Enum ttStyleEnum
-        TTStandard = 0
         TTBalloon = 1
     End Enum
 
     ''' <summary>
-    ''' Values match System.Windows.Forms.ToolTipIcon.
+    ''' Values match System.Windows.Forms.ToolTipIcon; 0, the default, shows no icon.
     ''' </summary>
     Public Enum ttIconType
-        TTNoIcon = 0
         TTIconInfo = 1
     End Enum
 
     Private oToolTip As ToolTip
     Private oControl As Control
 
-    Friend Property Style As ttStyleEnum = ttStyleEnum.TTStandard
-    Friend Property Icon As ttIconType = ttIconType.TTNoIcon
+    Friend Property Style As ttStyleEnum
+    Friend Property Icon As ttIconType
     Friend Property Title As String = ""
     Friend Property TipText As String = ""
     ''' <summary>

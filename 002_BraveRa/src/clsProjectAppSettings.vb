@@ -142,19 +142,19 @@ Friend Class clsProjectAppSettings
     End Property
     Friend Sub Set_Standard_Properties(NPropNode As Xml.XmlNode)
         For Each xnoProp As Xml.XmlNode In NPropNode.ChildNodes
-            Select Case xnoProp.Attributes.Item("name").Value
+            Select Case xnoProp.Attributes("name").Value
                 Case "span"
-                    Me.intSpan = xnoProp.Attributes.Item("value").Value
+                    Me.intSpan = xnoProp.Attributes("value").Value
                 Case "margin.left"
-                    Me.intMarginLeft = xnoProp.Attributes.Item("value").Value
+                    Me.intMarginLeft = xnoProp.Attributes("value").Value
                 Case "margin.right"
-                    Me.intMarginRight = xnoProp.Attributes.Item("value").Value
+                    Me.intMarginRight = xnoProp.Attributes("value").Value
                 Case "margin.top"
-                    Me.intMarginTop = xnoProp.Attributes.Item("value").Value
+                    Me.intMarginTop = xnoProp.Attributes("value").Value
                 Case "margin.bottom"
-                    Me.intMarginBottom = xnoProp.Attributes.Item("value").Value
+                    Me.intMarginBottom = xnoProp.Attributes("value").Value
                 Case "Color"
-                    Me.strBorderColor = xnoProp.Attributes.Item("value").Value
+                    Me.strBorderColor = xnoProp.Attributes("value").Value
             End Select
         Next
     End Sub

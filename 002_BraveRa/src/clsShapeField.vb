@@ -106,7 +106,7 @@ Friend Class clsShapeField
             Try
                 ' A missing field node or Relation attribute throws here. The getter then returns
                 ' "|", which is the "no relation" value everywhere in this class.
-                Return xnoFieldNode.Attributes.Item("Relation").Value
+                Return xnoFieldNode.Attributes("Relation").Value
             Catch ex As Exception
                 Return "|"
             End Try

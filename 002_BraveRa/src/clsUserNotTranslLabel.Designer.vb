@@ -27,11 +27,11 @@ Partial Class clsUserNotTranslLabel
         '
         'lblText
         '
+        Me.lblText.AutoSize = True
         Me.lblText.BackColor = System.Drawing.Color.Transparent
-        Me.lblText.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblText.Location = New System.Drawing.Point(0, 0)
         Me.lblText.Name = "lblText"
-        Me.lblText.Size = New System.Drawing.Size(150, 20)
+        Me.lblText.Size = New System.Drawing.Size(0, 13)
         Me.lblText.TabIndex = 0
         '
         'clsUserNotTranslLabel

@@ -22,7 +22,12 @@ Namespace Microsoft.Office.Core
         Private ReadOnly colBars As New List(Of CommandBar)
 
         Public Sub New()
-            colBars.Add(New CommandBar("Menu Bar"))
+            ' The host's menu bar holds its standard menus, as a real host's does.
+            Dim barMenu As New CommandBar("Menu Bar")
+            For Each strMenu As String In {"&File", "&Edit", "&View", "&Insert", "F&ormat", "&Tools", "&Window", "&Help"}
+                barMenu.Controls.Add(MsoControlType.msoControlPopup).Caption = strMenu
+            Next
+            colBars.Add(barMenu)
         End Sub
 
         ''' <summary>By name or by 1-based index; a missing bar throws as the host does.</summary>

@@ -231,7 +231,7 @@ Namespace Microsoft.Office.Interop.Visio
         Private Function WriteSheet(xml As XmlDocument, oShape As Shape) As XmlElement
             Dim xeSheet As XmlElement = xml.CreateElement(If(oShape Is DocumentSheet, "DocumentSheet", If(oShape.oPage IsNot Nothing AndAlso oShape Is oShape.oPage.PageSheet, "PageSheet", "Shape")))
             xeSheet.SetAttribute("ID", oShape.ID.ToString)
-            xeSheet.SetAttribute("Name", oShape.Name)
+            If oShape.strOwnName IsNot Nothing Then xeSheet.SetAttribute("Name", oShape.strOwnName)
             xeSheet.SetAttribute("UniqueID", oShape.strUniqueID)
             xeSheet.SetAttribute("Text", oShape.Text)
             For Each oSection As Section In oShape.colSections.Values
@@ -282,7 +282,7 @@ Namespace Microsoft.Office.Interop.Visio
 
         Private Sub ReadSheet(xeSheet As XmlElement, oShape As Shape)
             If xeSheet Is Nothing Then Return
-            If xeSheet.GetAttribute("Name") <> "Sheet." & oShape.ID Then oShape.Name = xeSheet.GetAttribute("Name")
+            If xeSheet.HasAttribute("Name") Then oShape.strOwnName = xeSheet.GetAttribute("Name")
             oShape.strUniqueID = xeSheet.GetAttribute("UniqueID")
             oShape.Text = xeSheet.GetAttribute("Text")
             For Each xeSection As XmlElement In xeSheet.SelectNodes("Section")

@@ -11,7 +11,7 @@ Namespace Microsoft.Office.Interop.Visio
         Friend ReadOnly oDocument As Document
         Friend ReadOnly colSections As New Dictionary(Of Short, Section)
         Private _strText As String = ""
-        Private _strName As String
+        Friend strOwnName As String
         Friend strUniqueID As String = ""
 
         Public Event CellChanged As EShape_CellChangedEventHandler
@@ -28,11 +28,13 @@ Namespace Microsoft.Office.Interop.Visio
 
         Public Property Name As String
             Get
-                If _strName Is Nothing Then Return "Sheet." & ID
-                Return _strName
+                If strOwnName IsNot Nothing Then Return strOwnName
+                If oPage Is Nothing Then Return "TheDoc"
+                If Me Is oPage.PageSheet Then Return "ThePage"
+                Return "Sheet." & ID
             End Get
             Set(value As String)
-                _strName = value
+                strOwnName = value
                 If oPage IsNot Nothing Then oPage.OnShapesChanged()
             End Set
         End Property
@@ -347,7 +349,7 @@ Namespace Microsoft.Office.Interop.Visio
                     Case ".jpg", ".jpeg" : fmt = System.Drawing.Imaging.ImageFormat.Jpeg
                     Case ".bmp" : fmt = System.Drawing.Imaging.ImageFormat.Bmp
                 End Select
-                bmp.Save(FileName, fmt)
+                bmp.Save(Visio.Document.LocalPath(FileName), fmt)
             End Using
         End Sub
     End Class

@@ -61,12 +61,15 @@ Public Class clsCalreRoTests
     End Function
 
     ' Answers the Save As dialog with a file in strTarget; first presses "Herunterladen" when the update dialog is open.
+    ' After 30 s it closes what is open, so that a broken job fails instead of waiting for a hand.
     Private Function AnswerDialogs(blnPressDownload As Boolean) As Windows.Forms.Timer
         Dim tim As New Windows.Forms.Timer With {.Interval = 100}
+        Dim dtEnd = Now.AddSeconds(30)
         AddHandler tim.Tick,
             Sub()
                 For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
                     Dim ctls = AllControls(frm)
+                    If Now > dtEnd Then frm.Close() : Continue For
                     Dim cmbFileName = ctls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.Text = "Setup.msi")
                     If cmbFileName IsNot Nothing Then
                         cmbFileName.Text = Path.Combine(strTarget, "Setup.msi")

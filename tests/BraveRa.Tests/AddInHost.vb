@@ -1,0 +1,76 @@
+Imports Visio = Microsoft.Office.Interop.Visio
+
+' The add-in's forms and timers share one host and one user settings file: no test runs beside another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Test helper: makes drawings with the host stand-in and starts the add-in on them the way the host
+''' example does (clsLORMEFENStarter.Start with the drawing window).
+''' </summary>
+Friend Module AddInHost
+
+    ''' <summary>Saves a new drawing of the given document type (REP, STD...) in strFolder; its first page
+    ''' holds one rectangle per shape type given (an empty type leaves the rectangle untyped).</summary>
+    Friend Function NewDrawing(strFolder As String, strName As String, strDocType As String, ParamArray strShapeTypes() As String) As String
+        Dim oApp As New Visio.Application
+        Dim oDoc As Visio.Document = oApp.Documents.Add("")
+        SetUserCell(oDoc.DocumentSheet, "OBRODORDocType", strDocType)
+        Dim x As Double = 1
+        For Each strType As String In strShapeTypes
+            Dim oShape As Visio.Shape = oDoc.Pages(1).DrawRectangle(x, 1, x + 1, 2)
+            If strType <> "" Then SetUserCell(oShape, "OBRODORShapeType", strType)
+            x += 2
+        Next
+        Dim strFile As String = Path.Combine(strFolder, strName)
+        oDoc.SaveAs(strFile)
+        oDoc.Close()
+        Return strFile
+    End Function
+
+    Friend Sub SetUserCell(oSheet As Visio.Shape, strRow As String, strValue As String)
+        If oSheet.CellExists("User." & strRow, 0) = 0 Then oSheet.AddNamedRow(Visio.VisSectionIndices.visSectionUser, strRow, 0)
+        oSheet.Cells("User." & strRow).Formula = """" & strValue & """"
+    End Sub
+
+    Friend Function NewFolder() As String
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "braveratest", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(strFolder)
+        Return strFolder
+    End Function
+
+    ''' <summary>Opens the drawings in a new host and starts the add-in with the active drawing window.</summary>
+    Friend Function StartAddIn(ParamArray strDrawings() As String) As clsApplication
+        Dim oApp As New Visio.Application
+        For Each strFile As String In strDrawings
+            oApp.Documents.Open(strFile)
+        Next
+        Dim oStarter As New clsLORMEFENStarter
+        oStarter.Start(oApp.ActiveWindow)
+        Pump()
+        Return oStarter.LORMEFENApplication
+    End Function
+
+    ''' <summary>Lets the message loop run, so that timers and queued events come through.</summary>
+    Friend Sub Pump(Optional intMilliseconds As Integer = 300)
+        Dim datEnd As Date = Now.AddMilliseconds(intMilliseconds)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While Now < datEnd
+    End Sub
+
+    ''' <summary>Closes the host's documents and every form left open, so the next test starts clean.</summary>
+    Friend Sub CloseAll(oApp As clsApplication)
+        If oApp IsNot Nothing Then
+            oApp.StopRunning()
+            For Each oDoc As Visio.Document In oApp.VisioApp.Documents.Cast(Of Visio.Document).ToList()
+                oDoc.Close()
+            Next
+        End If
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            frm.Dispose()
+        Next
+        Pump(50)
+    End Sub
+
+End Module
