@@ -41,6 +41,8 @@ Public Class clsApplication
             For Each doc As Visio.Document In VisioApp.Documents
                 colOpenedDocuments.AddDocument(doc)
             Next
+            ' Typing a new page shows a progress bar over the splash; the splash stays the form that Continue closes.
+            If oProgress.ActiveType <> clsProgress.enmProgessType.IntroForm Then oProgress.ofrmSingleProgress.DeactivateForm() : oProgress.Activate(clsProgress.enmProgessType.IntroForm)
             If mySet.blnCheckForUpdatesAtStartup AndAlso oLicence.FullVersion Then CheckForUpdates(False)
         Catch ex As Exception
             Show_Debugging_Message(enmDebugMessageType.Errors, "clsApplication.New", ex.ToString)
@@ -134,18 +136,18 @@ Public Class clsApplication
     End Sub
 
     ''' <summary>
-    ''' Projects are keyed by their master document's UniqueID, so closing the master removes the
-    ''' project.
+    ''' Projects are keyed by their master document's UniqueID as read when it was opened (reading it
+    ''' again makes a new one), so closing the master removes the project.
     ''' </summary>
     Private Sub VisioApp_BeforeDocumentClose(ByVal doc As Visio.Document) Handles VisioApp.BeforeDocumentClose
         Try
             colProjects.RemoveDocument(doc)
-            colOpenedDocuments.RemoveDoc(doc)
-            Dim strKey As String = GetDocProperties(doc).strDocUniqueID
-            If colProjects.ContainsKey(strKey) Then
+            If colOpenedDocuments.ContainsKey(doc.ID) Then
+                Dim strKey As String = CType(colOpenedDocuments(doc.ID), clsOpenedDocument).oVisDocProps.strDocUniqueID
                 If oActiveProject Is colProjects.GetProject(strKey) Then oActiveProject = Nothing
                 colProjects.RemoveProject(strKey)
             End If
+            colOpenedDocuments.RemoveDoc(doc)
         Catch ex As Exception
             Show_Debugging_Message(enmDebugMessageType.Errors, "BeforeDocumentClose", ex.ToString)
         End Try

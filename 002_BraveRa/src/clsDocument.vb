@@ -317,7 +317,7 @@ Friend Class clsDocument
     End Sub
 
 
-    Private Sub oVisioWin_WindowTurnedToPage(ByVal Window As Microsoft.Office.Interop.Visio.Window)
+    Private Sub oVisioWin_WindowTurnedToPage(ByVal Window As Microsoft.Office.Interop.Visio.Window) Handles oVisioWin.WindowTurnedToPage
         Try
             ' Pages are looked up by the Visio page ID of the application's active page. If the
             ' page is not found, oActivePage keeps its old value, and if that is Nothing, the log

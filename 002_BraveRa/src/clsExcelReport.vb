@@ -7,7 +7,6 @@ Imports System.Threading
 Friend Class clsExcelReport
     Inherits clsReport
     Private strExcelDot As String
-    Friend Shadows Property oOutputApplication As clsOutputApplication.clsExcelWB
 
     Friend Sub New(ByVal xmlTemplate As Xml.XmlDocument, ByVal ostrExcelDot As String, ByVal strPageRange As String, ByRef Project As clsProject)
         MyBase.New(xmlTemplate, ostrExcelDot, strPageRange, Project)

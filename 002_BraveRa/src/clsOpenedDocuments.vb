@@ -53,7 +53,7 @@ Friend Class clsOpenedDocuments
         ' it. Both comparisons are case-insensitive.
         For Each oOpenedDoc As clsOpenedDocument In Me.Values
             If oOpenedDoc.oVisDocProps.strDocPath = Project.strProjDocPath And oOpenedDoc.oVisDocProps.strProjDoc = Project.oMasterDoc.strVisioDocName Then
-                Project.colDocuments.AddDocument(oOpenedDoc.oVisDoc)
+                Project.AddDocument(oOpenedDoc.oVisDoc)
             End If
 
         Next

@@ -955,6 +955,7 @@ Friend Class clsShape
                 ' check runs only once moves have paused.
                 timSRDelay.Enabled = False
                 timSRDelay.Enabled = True
+                oDoc.shaVisShape_CellChanged(Cell)
         End Select
     End Sub
 

@@ -1,8 +1,7 @@
 Imports Microsoft.Office.Interop
 
 ''' <summary>
-''' Combo box field bound to the combo field type's mDV2 view. SetContent is empty, so no value is
-''' loaded from the XML here.
+''' Combo box field bound to the combo field type's mDV2 view; the chosen text is the field's value in the XML.
 ''' </summary>
 Friend Class clsShapeFieldCombobox
 	Inherits clsShapeField
@@ -17,6 +16,7 @@ Friend Class clsShapeFieldCombobox
 	Public Sub New(ByRef Shape As clsShape, ByRef ShapeTypeField As clsShapeTypeField)
         oShape = Shape
         oShapeTypeField = ShapeTypeField
+        MyBase.oShapeTypeField = ShapeTypeField
         If oShapeTypeField Is Nothing Then
             oShape.oDoc.oProject.oLORMEFENApp.Show_Debugging_Message(enmDebugMessageType.Errors, "Shapefield ohne Shapetype!", "")
         End If
@@ -35,6 +35,7 @@ Friend Class clsShapeFieldCombobox
 		cmb.DataSource = oShapeTypeField.mDV2
 		' The third column (index 2) of mDT2 supplies the displayed text.
 		cmb.DisplayMember = oShapeTypeField.mDT2.Columns(2).ColumnName
+		AddHandler cmb.SelectedIndexChanged, AddressOf ComboBox_SelectedIndexChanged
 		' Must run before the width calculation, because it sets Left.
 		SetControlSettings()
 		FieldControl.Width = oShape.oDoc.oAddonMainForm.tscMainContainer.ContentPanel.Width - FieldControl.Left - oShape.oDoc.oProject.oAppSettings.intMarginRight
@@ -56,7 +57,27 @@ Friend Class clsShapeFieldCombobox
         End If
     End Sub
 
+    Friend Overrides Property Value As String
+        Get
+            Return xnoFieldLangNode.InnerText
+        End Get
+        Set(value As String)
+            xnoFieldLangNode.InnerText = value
+        End Set
+    End Property
+
     Friend Overrides Sub SetContent()
+        FieldControl.ComboBox.Text = Value
+        FieldControl.blnInitInProgress = False
+    End Sub
+
+    ''' <summary>
+    ''' A choice of the user (not the filling in SetContent) goes into the XML; the shape is stored on deselect.
+    ''' </summary>
+    Private Sub ComboBox_SelectedIndexChanged(sender As Object, e As EventArgs)
+        If FieldControl Is Nothing OrElse FieldControl.blnInitInProgress Then Exit Sub
+        Value = FieldControl.ComboBox.Text
+        oShape.colChangedShapes.AddShape(oShape)
     End Sub
 
     Friend Overrides Sub DisposeControl()

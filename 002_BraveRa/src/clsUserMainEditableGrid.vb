@@ -79,7 +79,7 @@ Partial Friend Class clsUserMainEditableGrid
     ''' along the bottom. Example: with a border at Left 0, Width 372 and Height 157, the buttons
     ''' sit at Left 347, 322 and 297 and Top 132, and the grid is 131 high.
     ''' </summary>
-    Friend Overridable Sub ResizeMe()
+    Friend Overrides Sub ResizeMe()
         'This is a bug in regular ResizeMe Routine for this control
         'resize is called automatically in multiple control class even if control is not created
         ' ResizeMe should be called only after width and height is set

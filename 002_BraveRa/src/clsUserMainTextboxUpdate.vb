@@ -3,7 +3,7 @@ Partial Friend Class clsUserMainTextboxUpdate
 
     Public Event event_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
 
-    Friend Sub ResizeMe()
+    Friend Overrides Sub ResizeMe()
         With Me
             ' With the caption on top, the frame starts at the caption line and keeps its height.
             If .CaptionPos = enmPosition.top Then

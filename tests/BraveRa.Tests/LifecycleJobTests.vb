@@ -3,22 +3,211 @@ Imports Visio = Microsoft.Office.Interop.Visio
 ''' <summary>A and B: the add-in's lifecycle and what it does on the host's events.</summary>
 Public Class LifecycleJobTests
 
+    ''' <summary>Starts the add-in and goes on past the splash as "Continue trial" does, so host events count.</summary>
+    Friend Shared Function StartWorking(ParamArray strDrawings() As String) As clsApplication
+        Dim oApp As clsApplication = StartAddIn(strDrawings)
+        oApp.oProgress.Deactivate()
+        Return oApp
+    End Function
+
+    ''' <summary>A STD drawing of the project of Master.vsdx in the same folder (User.ProjDoc).</summary>
+    Friend Shared Function NewPart(strFolder As String, strName As String, ParamArray strShapeTypes() As String) As String
+        Dim strFile As String = NewDrawing(strFolder, strName, "STD", strShapeTypes)
+        Dim oHost As New Visio.Application
+        Dim oDoc As Visio.Document = oHost.Documents.Open(strFile)
+        SetUserCell(oDoc.DocumentSheet, "ProjDoc", "Master.vsdx")
+        oDoc.Save()
+        oDoc.Close()
+        Return strFile
+    End Function
+
+    ''' <summary>Answers the next question box (frm_MessageBox) with the given button and returns its message name.</summary>
+    Friend Shared Function AnswerNextQuestion(oResult As DialogResult) As Func(Of String)
+        Dim strAsked As String = Nothing
+        Dim tim As New Timer With {.Interval = 50}
+        AddHandler tim.Tick, Sub()
+                                 Dim frm As frm_MessageBox = Application.OpenForms.OfType(Of frm_MessageBox)().FirstOrDefault()
+                                 If frm Is Nothing OrElse Not frm.Visible Then Exit Sub
+                                 tim.Dispose()
+                                 strAsked = frm.Name
+                                 frm.DialogResult = oResult
+                             End Sub
+        tim.Start()
+        Return Function() strAsked
+    End Function
+
+    Private Shared Function ShapeOfType(oDoc As clsDocument, strType As String) As clsShape
+        Return oDoc.oActivePage.colShapes.Values.Cast(Of clsShape)().First(Function(s) s.oShapetype.strName = strType)
+    End Function
+
     <Fact>
-    Public Sub Explore()
+    Public Sub StdDrawingJoinsTheProjectOfItsMasterWhicheverOpensFirst()
         Dim strFolder As String = NewFolder()
-        Dim oApp As clsApplication = StartAddIn(NewDrawing(strFolder, "Master.vsdx", "REP", "FCT", "PST", ""))
+        Dim strMaster As String = NewDrawing(strFolder, "Master.vsdx", "REP", "FCT")
+        Dim strPart As String = NewPart(strFolder, "Part.vsdx", "FUN")
+
+        Dim oApp As clsApplication = StartWorking(strMaster)
         Try
-            oApp.oProgress.Deactivate()
-            Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
-            Console.WriteLine("panel " & (oDoc.oAddonMainForm IsNot Nothing))
-            Dim oWin As Visio.Window = oApp.VisioApp.ActiveWindow
-            Dim oVisShape As Visio.Shape = oApp.VisioApp.ActivePage.Shapes(1)
-            oWin.Select(oVisShape, 2)
+            oApp.VisioApp.Documents.Open(strPart)
             Pump()
-            Console.WriteLine("active " & (oDoc.oActiveShape IsNot Nothing))
-            For Each c As Control In oDoc.oAddonMainForm.tscMainContainer.ContentPanel.Controls
-                Console.WriteLine(c.GetType.Name & " " & c.Text)
-            Next
+            Assert.Equal(1, oApp.colProjects.Count)
+            Assert.Equal(2, oApp.oActiveProject.colDocuments.Count)
+        Finally
+            CloseAll(oApp)
+        End Try
+
+        ' Opened alone, the part brings its master along (asked only with a full licence).
+        oApp = StartWorking(strPart)
+        Try
+            Assert.Equal(1, oApp.colProjects.Count)
+            Dim oProject As clsProject = CType(oApp.colProjects.Values.Cast(Of Object)().Single(), clsProject)
+            Assert.Equal({"Master.vsdx", "Part.vsdx"}, oProject.colDocuments.Values.Cast(Of clsDocument)().Select(Function(d) d.strVisioDocName).OrderBy(Function(s) s).ToArray())
+            Assert.Equal(2, oProject.colConnectedDocuments.Count)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TrialProjectTakesNoDocumentWhenTheFolderHoldsMoreThanTwoDrawings()
+        Dim strFolder As String = NewFolder()
+        NewDrawing(strFolder, "Master.vsdx", "REP", "FCT")
+        Dim strPart As String = NewPart(strFolder, "Part.vsdx", "FUN")
+        NewPart(strFolder, "Other.vsdx")
+        Dim strMessage As String = Nothing
+        Dim tim As New Timer With {.Interval = 50}
+        AddHandler tim.Tick, Sub()
+                                 Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                                 If box Is Nothing Then Exit Sub
+                                 tim.Dispose()
+                                 strMessage = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                                 box.Close()
+                             End Sub
+        tim.Start()
+        Dim oApp As clsApplication = StartWorking(strPart)
+        Try
+            Dim oProject As clsProject = CType(oApp.colProjects.Values.Cast(Of Object)().Single(), clsProject)
+            Assert.Equal({"Master.vsdx"}, oProject.colDocuments.Values.Cast(Of clsDocument)().Select(Function(d) d.strVisioDocName).ToArray())
+            Assert.Equal(modLocalization.GetText(32), strMessage)
+        Finally
+            tim.Dispose()
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PagesAddedTurnedToAndDeletedFollowTheWindow()
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT"))
+        Try
+            Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
+            Dim oFirst As clsPage = oDoc.oActivePage
+            Dim oVisPage As Visio.Page = oDoc.oVisioDoc.Pages.Add()
+            Dim oNew As clsPage = oDoc.colPages.GetPage(oVisPage)
+            Assert.NotNull(oNew)
+            Assert.Equal("STD", oVisPage.PageSheet.Cells("User.OBRODORPageType").ResultStr(0))
+
+            oDoc.oVisioWin.Page = oVisPage
+            Assert.Same(oNew, oDoc.oActivePage)
+            oDoc.oVisioWin.Page = oFirst.vpaVisPage
+            Assert.Same(oFirst, oDoc.oActivePage)
+
+            oVisPage.Delete(1)
+            Assert.Null(oDoc.colPages.GetPage(oVisPage))
+            Assert.Equal(1, oDoc.colPages.Count)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ActivatingAWindowMakesItsDrawingAndProjectActive()
+        Dim strFolder As String = NewFolder()
+        Dim oApp As clsApplication = StartWorking(NewDrawing(strFolder, "First.vsdx", "REP", "FCT"))
+        Try
+            Dim oFirst As clsProject = oApp.oActiveProject
+            oApp.VisioApp.Documents.Open(NewDrawing(NewFolder(), "Second.vsdx", "REP", "MUN"))
+            Pump()
+            Dim oSecond As clsProject = oApp.colProjects.Values.Cast(Of clsProject)().Single(Function(p) p IsNot oFirst)
+            oSecond.oMasterDoc.oVisioWin.Activate()
+            Assert.Same(oSecond, oApp.oActiveProject)
+            Assert.Same(oSecond.oMasterDoc, oSecond.oActiveDocument)
+            oFirst.oMasterDoc.oVisioWin.Activate()
+            Assert.Same(oFirst, oApp.oActiveProject)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MovedShapeSnapsToTheGridAndTakesTheShapeItLiesInAsRelation()
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN", "FUN"))
+        Try
+            Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
+            Dim oMun As clsShape = ShapeOfType(oDoc, "MUN")
+            Dim oFun As clsShape = ShapeOfType(oDoc, "FUN")
+            oMun.colShapeFields.GetShapeField("Name").Value = "Pumps"
+            oMun.StoreXML()
+
+            oDoc.oVisioWin.Select(oFun.shaVisShape, Visio.VisSelectArgs.visSelect)
+            ' Dragged onto the MUN shape, off the FUN grid (50 mm wide, 5 mm span).
+            oFun.shaVisShape.Cells("PinX").Result(Visio.VisUnitCodes.visMillimeters) = oMun.shaVisShape.Cells("PinX").Result(Visio.VisUnitCodes.visMillimeters) + 3
+            Pump(1000)
+            Assert.Equal(0, oFun.GetDiffX(), 6)
+            Assert.Equal("Pumps", oFun.colShapeFields.GetShapeField("MUN").MasterField.Value)
+            Assert.Contains("Relation", oFun.shaVisShape.Cells("Prop.data1").Formula)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeletingAShapeWithChildShapesAsksFirst()
+        ' A master shape on the master page and a shape on a standard page that refers to it.
+        Dim strFile As String = NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT")
+        Dim oHost As New Visio.Application
+        Dim oVisDoc As Visio.Document = oHost.Documents.Open(strFile)
+        Dim oMasterPage As Visio.Page = oVisDoc.Pages(1)
+        SetUserCell(oMasterPage.PageSheet, "OBRODORPageType", "REP")
+        Dim oChild As Visio.Shape = oVisDoc.Pages.Add().DrawRectangle(1, 1, 2, 2)
+        SetUserCell(oChild, "OBRODORShapeType", "FCT")
+        oChild.AddNamedRow(Visio.VisSectionIndices.visSectionProp, "data1", 0)
+        oChild.Cells("Prop.data1").Formula = String.Format("""<Shape Relation=""""{0}|{1}""""/>""", oMasterPage.ID, oMasterPage.Shapes(1).ID)
+        oVisDoc.Save()
+        oVisDoc.Close()
+
+        Dim oApp As clsApplication = StartWorking(strFile)
+        Try
+            Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
+            Dim oVisMaster As Visio.Shape = oDoc.oActivePage.vpaVisPage.Shapes(1)
+            Assert.Equal(1, oDoc.oActivePage.colShapes.GetShape(oVisMaster).colChildShapes.Count)
+
+            oDoc.oVisioWin.Select(oVisMaster, Visio.VisSelectArgs.visSelect)
+            Dim strAsked As Func(Of String) = AnswerNextQuestion(DialogResult.No)
+            oDoc.oVisioWin.Selection.Delete()
+            Assert.Equal("frmDeleteShapesWithChilds", strAsked())
+            Assert.Equal(1, oDoc.oActivePage.vpaVisPage.Shapes.Count)
+
+            strAsked = AnswerNextQuestion(DialogResult.Yes)
+            oDoc.oVisioWin.Selection.Delete()
+            Assert.Equal("frmDeleteShapesWithChilds", strAsked())
+            Assert.Equal(0, oDoc.oActivePage.vpaVisPage.Shapes.Count)
+            Assert.Equal(0, oDoc.oActivePage.colShapes.Count)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StoppedAddInLeavesLaterDrawingsAlone()
+        Dim strFolder As String = NewFolder()
+        Dim oApp As clsApplication = StartWorking(NewDrawing(strFolder, "Master.vsdx", "REP", "FCT"))
+        Try
+            Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
+            oApp.StopRunning()
+            Assert.Null(oDoc.colPages)
+            oApp.VisioApp.Documents.Open(NewDrawing(NewFolder(), "Later.vsdx", "REP", "MUN"))
+            Pump()
+            Assert.Equal(1, oApp.colProjects.Count)
         Finally
             CloseAll(oApp)
         End Try

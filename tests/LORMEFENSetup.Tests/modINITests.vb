@@ -2,7 +2,12 @@ Imports LORMEFENSetup
 
 ''' <summary>modINI's rules, on a real ini file through the kernel32 stand-in.</summary>
 Public Class modINITests
+    Implements IDisposable
     Private ReadOnly file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".ini")
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        IO.File.Delete(file)
+    End Sub
 
     <Fact>
     Public Sub LineBreaks_AreStoredAsPercentCr_AndReadBack()
