@@ -6,12 +6,14 @@ cd "$(dirname "$0")"
 dotnet build LORMEFEN.slnx -nologo -clp:ErrorsOnly
 [ "$1" = test ] || exit 0
 export MONO_IOMAP=all
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+packages=$(dotnet nuget locals global-packages -l | sed "s/^global-packages: //")
+runner=$(ls "$packages"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   out=$(mktemp -d)
   # A fresh HOME gives each test assembly a fresh registry (HKCU) and user data folder.
-  HOME=$out xvfb-run -a mono "$runner" "$dll" -noshadow -xml "$out/result.xml" || true
+  # A fresh MONO_REGISTRY_PATH does the same for the machine hives (HKCR).
+  HOME=$out MONO_REGISTRY_PATH=$out/registry timeout 1800 xvfb-run -a mono "$runner" "$dll" -noshadow -xml "$out/result.xml" || true
   p=$(grep -o 'passed="[0-9]*"' "$out/result.xml" | head -1 | grep -o '[0-9]*' || echo 0)
   f=$(grep -o 'failed="[0-9]*"' "$out/result.xml" | head -1 | grep -o '[0-9]*' || echo 1)
   passed=$((passed + ${p:-0})); failed=$((failed + ${f:-1}))

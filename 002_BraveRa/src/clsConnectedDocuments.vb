@@ -21,9 +21,8 @@ Public Class clsConnectedDocuments
 
     Private Sub CollectVisioDocs()
         Dim oFiles As IO.FileInfo()
-        ' In .NET, a pattern with a three-letter extension also matches longer extensions such as
-        ' .vsdx.
-        oFiles = GetFilesInFolder(oProject.strProjDocPath, "*.vsd")
+        ' The pattern matches .vsd and longer extensions such as .vsdx on every platform.
+        oFiles = GetFilesInFolder(oProject.strProjDocPath, "*.vsd*")
         AddCollectedDocuments(oFiles)
 
     End Sub

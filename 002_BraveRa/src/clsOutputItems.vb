@@ -664,6 +664,7 @@ Public Class clsOutputItems
                     ElseIf TypeOf _oRowItem Is clsSelEditableDataRow Then
                         CType(_oRowItem, clsSelEditableDataRow)(strFieldName).Value = Value
                     End If
+                    CType(_oRowItem, clsDataRow).oDataRows.oShapeField.oShape.StoreXML()
                 Catch ex As Exception
 
                 End Try
@@ -743,6 +744,7 @@ Public Class clsOutputItems
                             oShapeField = oShape.colShapeFields.GetShapeField(strFieldNameAttribut)
                             If Not oShapeField Is Nothing Then
                                 oShapeField.ValueOfLang(_oReport.strImportTargetLanguage) = Value
+                                oShapeField.MasterField.oShape.StoreXML()
                             End If
                         End If
                     End If

@@ -87,4 +87,10 @@ Friend Class clsShapeFieldCombobox
         End If
     End Sub
 
+    ''' <summary>
+    ''' The chosen text is no shape text, so switching the language changes nothing here.
+    ''' </summary>
+    Friend Overrides Sub ChangeActiveLanguage()
+    End Sub
+
 End Class

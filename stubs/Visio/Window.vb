@@ -254,9 +254,10 @@ Namespace Microsoft.Office.Interop.Visio
             For Each oChild As Window In Windows
                 oChild.CloseWindow()
             Next
-            RaiseEvent BeforeWindowClosed(Me)
+            ' A Close from a BeforeWindowClosed handler finds the window already closing.
             Dim frm As System.Windows.Forms.Form = Form
             Form = Nothing
+            RaiseEvent BeforeWindowClosed(Me)
             If oParent Is Nothing Then
                 oApplication.OnWindowClosed(Me)
             Else

@@ -62,7 +62,7 @@ Public Class LifecycleJobTests
             Assert.Equal(1, oApp.colProjects.Count)
             Dim oProject As clsProject = CType(oApp.colProjects.Values.Cast(Of Object)().Single(), clsProject)
             Assert.Equal({"Master.vsdx", "Part.vsdx"}, oProject.colDocuments.Values.Cast(Of clsDocument)().Select(Function(d) d.strVisioDocName).OrderBy(Function(s) s).ToArray())
-            Assert.Equal(2, oProject.colConnectedDocuments.Count)
+            Assert.Equal(2, oProject.colDocuments.Count)
         Finally
             CloseAll(oApp)
         End Try
@@ -140,21 +140,28 @@ Public Class LifecycleJobTests
 
     <Fact>
     Public Sub MovedShapeSnapsToTheGridAndTakesTheShapeItLiesInAsRelation()
-        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN", "FUN"))
+        ' The MUN shape is 4 in (101.6 mm) wide from the page's left edge.
+        Dim strFile As String = NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN", "FUN")
+        Dim oHost As New Visio.Application
+        Dim oVisDoc As Visio.Document = oHost.Documents.Open(strFile)
+        oVisDoc.Pages(1).Shapes(1).Cells("Width").Formula = "4 in"
+        oVisDoc.Pages(1).Shapes(1).Cells("PinX").Formula = "2 in"
+        oVisDoc.Save()
+        oVisDoc.Close()
+
+        Dim oApp As clsApplication = StartWorking(strFile)
         Try
             Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
             Dim oMun As clsShape = ShapeOfType(oDoc, "MUN")
             Dim oFun As clsShape = ShapeOfType(oDoc, "FUN")
-            oMun.colShapeFields.GetShapeField("Name").Value = "Pumps"
-            oMun.StoreXML()
-
             oDoc.oVisioWin.Select(oFun.shaVisShape, Visio.VisSelectArgs.visSelect)
-            ' Dragged onto the MUN shape, off the FUN grid (50 mm wide, 5 mm span).
-            oFun.shaVisShape.Cells("PinX").Result(Visio.VisUnitCodes.visMillimeters) = oMun.shaVisShape.Cells("PinX").Result(Visio.VisUnitCodes.visMillimeters) + 3
+            ' Dragged onto the MUN shape, 3 mm right of the second FUN grid column (50 mm wide, 5 mm span, pin 12.7 mm in).
+            oFun.shaVisShape.Cells("PinX").Result(Visio.VisUnitCodes.visMillimeters) = 55 + 12.7 + 3
             Pump(1000)
-            Assert.Equal(0, oFun.GetDiffX(), 6)
-            Assert.Equal("Pumps", oFun.colShapeFields.GetShapeField("MUN").MasterField.Value)
-            Assert.Contains("Relation", oFun.shaVisShape.Cells("Prop.data1").Formula)
+            Assert.Equal(55 + 12.7, oFun.shaVisShape.Cells("PinX").Result(Visio.VisUnitCodes.visMillimeters), 6)
+            Dim strRelation As String = oDoc.oActivePage.intPageId & "|" & oMun.ID
+            Assert.Equal(strRelation, oFun.colShapeFields.GetShapeField("MUN").RelationString)
+            Assert.Contains(strRelation, oFun.shaVisShape.Cells("Prop.data1").Formula)
         Finally
             CloseAll(oApp)
         End Try

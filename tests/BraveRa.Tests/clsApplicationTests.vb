@@ -1,7 +1,8 @@
 Imports System.Reflection
 Imports Visio = Microsoft.Office.Interop.Visio
 
-''' <summary>A3/A4 through the host's document events once the add-in runs, and K3: the licence on a fresh registry.</summary>
+''' <summary>What the application object does on the host's events (A3/A4 after start, B16 marker), K3: the licence on a
+''' fresh registry, and J8c: the update checker's start.</summary>
 Public Class clsApplicationTests
 
     <Fact>
@@ -54,6 +55,48 @@ Public Class clsApplicationTests
             Assert.Equal("", oLicence.strRegCode)
         Finally
             CloseAll(oApp)
+        End Try
+    End Sub
+
+
+    <Fact>
+    Public Sub ShapeDoubleClickMarkerTogglesTheShapeBuilder()
+        Dim oApp As clsApplication = StartAddIn(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN"))
+        Try
+            Dim frmPanel As frm_LORMEFENMain = oApp.oActiveProject.oActiveDocument.oAddonMainForm
+            Dim lstShown As New List(Of Boolean)
+            For i As Integer = 1 To 2
+                oApp.VisioApp.QueueMarkerEvent("ToggleTools")
+                Pump()
+                lstShown.Add(frmPanel.blnShowShapeBuilderForm)
+            Next
+            Assert.Equal({True, False}, lstShown)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    ''' <summary>The update checker is started beside the add-in with its fixed command line:
+    ''' url architecture key installedVersion manual.</summary>
+    <Fact>
+    Public Sub ManualUpdateCheckStartsTheCheckerWithItsCommandLine()
+        Dim strChecker As String = Path.Combine(Path.GetDirectoryName(GetType(clsApplication).Assembly.Location), "CalreRo.exe")
+        Dim strArgs As String = Path.Combine(NewFolder(), "args.txt")
+        File.WriteAllText(strChecker, "#!/bin/sh" & vbLf & "printf '%s\n' ""$@"" > '" & strArgs & "'" & vbLf)
+        Process.Start(New ProcessStartInfo("chmod", "+x """ & strChecker & """") With {.UseShellExecute = False}).WaitForExit()
+        Dim oApp As clsApplication = StartAddIn(NewDrawing(NewFolder(), "Master.vsdx", "REP"))
+        Try
+            oApp.CheckForUpdates(True)
+            For i As Integer = 1 To 100
+                If File.Exists(strArgs) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Threading.Thread.Sleep(200)
+            Assert.Equal({mySet.strUpdatePath, If(Environment.Is64BitProcess, "x64", "x86"), "", My.Application.Info.Version.ToString(), "True"},
+                         File.ReadAllLines(strArgs))
+        Finally
+            CloseAll(oApp)
+            File.Delete(strChecker)
         End Try
     End Sub
 

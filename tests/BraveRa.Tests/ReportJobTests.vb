@@ -1,0 +1,127 @@
+Imports System.IO.Compression
+
+''' <summary>C1–C4, J1–J3: Word and Excel reports, the translation import from Excel and the web export.</summary>
+Public Class ReportJobTests
+
+    ''' <summary>The text of the named part of an Office file (.xlsx/.docx are zip packages).</summary>
+    Private Shared Function PartText(strFile As String, strPart As String) As String
+        Using oZip As ZipArchive = ZipFile.OpenRead(strFile)
+            Using sr As New StreamReader(oZip.GetEntry(strPart).Open())
+                Return sr.ReadToEnd()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Clicks the menu item, lets the dialog opened by it create its file and returns the file.</summary>
+    Private Shared Function CreateReport(Of T As Form)(mni As ToolStripMenuItem, strProgID As String, fill As Action(Of T)) As String
+        Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(strProgID).Close()
+        Dim strFile As String = Nothing
+        WhenShown(Of T)(fill)
+        Dim strOut As String = CaptureOutput(Sub()
+                                                 mni.PerformClick()
+                                                 Pump(1500)
+                                             End Sub)
+        Dim m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(strOut, "saved to (.+)")
+        Assert.True(m.Success, strOut)
+        Return m.Groups(1).Value.Trim()
+    End Function
+
+    <Fact>
+    Public Sub ExcelReportHoldsTheShapeData()
+        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "Pump", "Valve"))
+        Try
+            Dim strFile As String = CreateReport(Of frm_ExcelReport)(Panel(oApp).mniExcelExport, "Excel.Application",
+                Sub(dlg)
+                    dlg.rbtAllPages.Checked = True
+                    dlg.btnCreate.PerformClick()
+                End Sub)
+            Dim strStrings As String = PartText(strFile, "xl/sharedStrings.xml")
+            Dim strSheet As String = PartText(strFile, "xl/worksheets/sheet1.xml")
+            Assert.Contains("Nummer / Number", strStrings)
+            ' Ordered by Index: Pump (10) in row 2, Valve (20) in row 3.
+            Assert.Matches("r=""A2""[^>]*><x:v>10<.*r=""A3""[^>]*><x:v>20<", strSheet)
+            Assert.True(strStrings.IndexOf("Pump") < strStrings.IndexOf("Valve"), strStrings)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WordReportHoldsTheShapeData()
+        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "Pump", "Valve"))
+        Try
+            Dim strFile As String = CreateReport(Of frm_WordReport)(Panel(oApp).mniWordReport, "Word.Application",
+                Sub(dlg)
+                    dlg.rbtAllPages.Checked = True
+                    dlg.btnCreate.PerformClick()
+                End Sub)
+            Dim strText As String = Text.RegularExpressions.Regex.Replace(PartText(strFile, "word/document.xml"), "<[^>]+>", "|")
+            Assert.Matches("10\|+Pump.*20\|+Valve", strText)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TranslationImportStoresTheValuesInTheShapes()
+        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "Pump", "Valve"))
+        Try
+            Dim strFile As String = CreateReport(Of frm_ExcelReport)(Panel(oApp).mniExcelExport, "Excel.Application",
+                Sub(dlg)
+                    dlg.rbtAllPages.Checked = True
+                    dlg.btnCreate.PerformClick()
+                End Sub)
+            ' The translator writes the English names into the workbook.
+            Using oZip As ZipArchive = ZipFile.Open(strFile, ZipArchiveMode.Update)
+                Dim oEntry As ZipArchiveEntry = oZip.GetEntry("xl/sharedStrings.xml")
+                Dim strXml As String
+                Using sr As New StreamReader(oEntry.Open())
+                    strXml = sr.ReadToEnd().Replace(">Pump<", ">Pump EN<").Replace(">Valve<", ">Valve EN<")
+                End Using
+                oEntry.Delete()
+                Using sw As New StreamWriter(oZip.CreateEntry("xl/sharedStrings.xml").Open())
+                    sw.Write(strXml)
+                End Using
+            End Using
+
+            ' The menu item is shown only after the developer key; the dialog is opened as its handler does.
+            Dim dlgImport As New frm_ExcelImport(oApp.oActiveProject)
+            dlgImport.Show()
+            dlgImport.fbcExcelImportFile.txtFullPath.Text = strFile
+            dlgImport.cmbImportAsLanguage.SelectedItem = oApp.oActiveProject.oUserDefinedProjSettings.colLanguages.First(Function(l) l.strLangID = "l3")
+            dlgImport.rbtAllPages.Checked = True
+            CaptureOutput(Sub() dlgImport.btnImport.PerformClick())
+
+            Dim strStored As String = String.Join("", oApp.VisioApp.ActiveDocument.Pages(1).Shapes.Cast(Of Microsoft.Office.Interop.Visio.Shape).Select(Function(s) StoredXml(s)))
+            Assert.Contains("<l2>Pump</l2><l3>Pump EN</l3>", strStored)
+            Assert.Contains("<l2>Valve</l2><l3>Valve EN</l3>", strStored)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WebExportWritesThePagesAndTheFramework()
+        Dim strFolder As String = NewFolder()
+        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(strFolder, "Pump", "Valve"))
+        Try
+            Dim strWeb As String = Path.Combine(strFolder, "web")
+            Directory.CreateDirectory(strWeb)
+            ' As the menu handler does, with the file the save dialog would return.
+            Dim oExport As New clsWebExport(oApp.oActiveProject)
+            oExport.ExportPathAndFile = Path.Combine(strWeb, "plan.html")
+            oExport.StartExport()
+            For Each strName As String In {"plan.html", "plan_1.png", "plan_frameset.js", "index.html", "topframe.html", "lormefen.png"}
+                Assert.True(File.Exists(Path.Combine(strWeb, strName)), strName)
+            Next
+            ' The page's shapes with their exported fields, and a tab per document in the top frame.
+            Dim strData As String = File.ReadAllText(Path.Combine(strWeb, "plan_data.xml"))
+            Assert.Matches("Text=""Pump"">\s*<Prop Name=""data1""[^\n]*\n\s*<Prop Name=""Name"" Label=""0"" Value=""Pump""", strData)
+            Assert.Contains("Value=""Valve""", strData)
+            Assert.Contains("LoadFrame(1, './plan.html');", File.ReadAllText(Path.Combine(strWeb, "topframe.html")))
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+End Class
