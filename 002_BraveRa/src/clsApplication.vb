@@ -141,13 +141,14 @@ Public Class clsApplication
     ''' </summary>
     Private Sub VisioApp_BeforeDocumentClose(ByVal doc As Visio.Document) Handles VisioApp.BeforeDocumentClose
         Try
-            colProjects.RemoveDocument(doc)
             If colOpenedDocuments.ContainsKey(doc.ID) Then
                 Dim strKey As String = CType(colOpenedDocuments(doc.ID), clsOpenedDocument).oVisDocProps.strDocUniqueID
                 If oActiveProject Is colProjects.GetProject(strKey) Then oActiveProject = Nothing
                 colProjects.RemoveProject(strKey)
             End If
             colOpenedDocuments.RemoveDoc(doc)
+            ' Last, as it runs the projects' windows (a failing one leaves the rest done).
+            colProjects.RemoveDocument(doc)
         Catch ex As Exception
             Show_Debugging_Message(enmDebugMessageType.Errors, "BeforeDocumentClose", ex.ToString)
         End Try

@@ -3,6 +3,7 @@ Friend Class clsSelEditableDataRows : Inherits clsDataRows
     Friend Sub New(ByRef ShapeField As clsShapeFieldSelEditableGrid)
         MyBase.New(ShapeField)
         oShapeField = ShapeField
+        InitRows(ShapeField.xnoFieldLangNode)
     End Sub
     Friend Overrides Sub InitRows(nxmlFieldNode As Xml.XmlNode)
         For Each xnoAction As Xml.XmlNode In nxmlFieldNode.ChildNodes

@@ -71,6 +71,20 @@ Friend Class clsShapeFieldCombobox
         FieldControl.blnInitInProgress = False
     End Sub
 
+    Friend Overrides Sub Refresh()
+        SetContent()
+    End Sub
+
+    ''' <summary>
+    ''' The chosen text is no shape text and has no language nodes, so a language switch or an XML
+    ''' adaption leaves it as it is.
+    ''' </summary>
+    Friend Overrides Sub ChangeActiveLanguage()
+    End Sub
+
+    Friend Overrides Sub AdaptXMLStructure()
+    End Sub
+
     ''' <summary>
     ''' A choice of the user (not the filling in SetContent) goes into the XML; the shape is stored on deselect.
     ''' </summary>
@@ -85,12 +99,6 @@ Friend Class clsShapeFieldCombobox
             FieldControl.Dispose()
             FieldControl = Nothing
         End If
-    End Sub
-
-    ''' <summary>
-    ''' The chosen text is no shape text, so switching the language changes nothing here.
-    ''' </summary>
-    Friend Overrides Sub ChangeActiveLanguage()
     End Sub
 
 End Class

@@ -71,7 +71,7 @@ Public Class clsUserLangBox
     Private Sub RefreshDgv()
         ' Setting an interim value forces the grid to reread the changed list. The unbound ticks
         ' are lost, so they are restored from strActiveLang.
-        Me.dgvLanguage.DataSource = ""
+        Me.dgvLanguage.DataSource = Nothing
         Me.dgvLanguage.DataSource = oDataSource
         Me.strActiveLangID = oDataSource.strActiveLang
     End Sub

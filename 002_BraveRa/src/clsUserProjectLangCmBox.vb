@@ -54,7 +54,7 @@ Public Class clsUserProjectLangCmBox
     Private Sub cmbLanguage_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbLanguage.SelectedIndexChanged
         Dim strLangTag As String = ""
         Try
-            strLangTag = strLangArray(1, cmbLanguage.SelectedIndex)
+            strLangTag = SelectedLangTag
             RaiseEvent event_LanguageChanged(strLangTag)
         Catch ex As Exception
             RaiseEvent event_LanguageChanged("")

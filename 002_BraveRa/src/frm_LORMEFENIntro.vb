@@ -472,7 +472,8 @@ Friend Class frm_LORMEFENIntro
         On Error Resume Next
         'hier aktuell eigenschaftsfenster öffnen:
         strEnteredPass &= CType(e.KeyCode, String)
-        If oLORMEFENApp.oLicence.LicenceInfo.Name.Substring(1, intLength) = strCompName Then
+        ' Mid gives "" without a licence name; Substring would throw and Resume Next would enter the block.
+        If Mid(oLORMEFENApp.oLicence.LicenceInfo.Name, 2, intLength) = strCompName Then
             If strEnteredPass = strPasswd Then
                 frmDebug = New frm_Debugging(Me.oLORMEFENApp)
                 oLORMEFENApp.frmDebug = frmDebug

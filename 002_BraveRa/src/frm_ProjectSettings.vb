@@ -39,6 +39,7 @@ Public Class frm_ProjectSettings
         ' Reopens the panel that was selected when the dialog last saved.
         Me.usbProjSettings.PerfomClick(mySet.strLastSelectedProjectOptionButton)
         Me.chkGridTrueForAllPages.Checked = mySet.blnGridRulerTrueForAllPages
+        Me.chkMultifileProject.Checked = Me.oProject.blnMultifile
         Call Me.LoadGridSettings()
 
     End Sub

@@ -4,6 +4,8 @@ Public Class frm_Translation
 	Friend oLORMEFENMain As frm_LORMEFENMain
 	
 	Dim oProject As clsProject
+	' The field last shown, shown again when another language is chosen in the combo box.
+	Private oActiveField As Object
 	
 	Friend Sub New(ByRef Doc As clsDocument)
 		
@@ -51,7 +53,7 @@ Public Class frm_Translation
 	''' </summary>
 	Friend Sub ActivateShapeField(Optional ByRef oObject As Object = Nothing)
 		
-		
+		oActiveField = oObject
 		Try
 			
 			If oObject Is Nothing Then
@@ -149,6 +151,10 @@ Public Class frm_Translation
         myXml.SaveSettings(mySet)
 	End Sub
 	
+	
+	Private Sub ucmbProgramLanguage_event_LanguageChanged(ByVal strLangTag As String) Handles ucmbProgramLanguage.event_LanguageChanged
+		ActivateShapeField(oActiveField)
+	End Sub
 	
 	Private Sub frm_Translation_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 		

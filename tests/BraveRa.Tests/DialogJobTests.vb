@@ -23,6 +23,210 @@ Public Class DialogJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AlignToGridSnapsEachTypeToItsOwnGrid()
+        Dim oApp As clsApplication = StartAddIn(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FUN", "MUN"))
+        Try
+            WhenShown(Of frm_GridAlignment)(Sub(dlg) dlg.btAdjustGrid.PerformClick())
+            Panel(oApp).mniAlignGrid.PerformClick()
+            ' Both rectangles are 1 in wide, pin 1.5 in high; FUN cells are 50+5 x 25+5 mm, MUN cells 60+5 x 30+5 mm.
+            Dim oShapes As Visio.Shapes = oApp.VisioApp.ActiveDocument.Pages(1).Shapes
+            Assert.Equal({12.7, 42.7}, Pin(oShapes(1)))
+            Assert.Equal({77.7, 47.7}, Pin(oShapes(2)))
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    Private Shared Function Pin(oShape As Visio.Shape) As Double()
+        Return {Math.Round(oShape.Cells("PinX").Result(Visio.VisUnitCodes.visMillimeters), 3), Math.Round(oShape.Cells("PinY").Result(Visio.VisUnitCodes.visMillimeters), 3)}
+    End Function
+
+    <Fact>
+    Public Sub PageOptionsMakeAMasterPageWithItsOwnGridOrigin()
+        Dim oApp As clsApplication = StartAddIn(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FUN"))
+        Try
+            Dim blnPanelShown As Boolean
+            WhenShown(Of frm_ProgramPageOptions)(Sub(dlg)
+                                                     blnPanelShown = dlg.pnlGeneralSettings.Visible AndAlso dlg.usbPageOptionButtonBar.SelectedButton = "btnPageProps"
+                                                     dlg.rbtMasterPage.Checked = True
+                                                     dlg.chkGridTrueForAllPages.Checked = False
+                                                     dlg.txtGridX.Text = "10"
+                                                     dlg.txtGridY.Text = "20"
+                                                     dlg.btOK.PerformClick()
+                                                 End Sub)
+            Panel(oApp).mniPageProperties.PerformClick()
+            Assert.True(blnPanelShown)
+            Dim oPage As Visio.Page = oApp.VisioApp.ActiveDocument.Pages(1)
+            Assert.Equal("""REP""", oPage.PageSheet.Cells("User.OBRODORPageType").Formula)
+            Assert.Contains("<XYOrigin X=""""10"""" Y=""""20"""">", oPage.PageSheet.Cells("Prop.PageData").Formula)
+            Assert.Contains("LORMEFENRepBorder", oPage.Shapes.Cast(Of Visio.Shape).Select(Function(s) s.Name))
+
+            ' A master page holding shapes can't be made a standard page again.
+            Dim blnStandardEnabled As Boolean = True
+            WhenShown(Of frm_ProgramPageOptions)(Sub(dlg)
+                                                     blnStandardEnabled = dlg.rbtStandardPage.Enabled
+                                                     dlg.btCancel.PerformClick()
+                                                 End Sub)
+            Panel(oApp).mniPageProperties.PerformClick()
+            Assert.False(blnStandardEnabled)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ProjectSettingsStoreGridOriginNewLanguageAndSwitchTheShapeTexts()
+        Dim oApp As clsApplication = StartWithLanguage(NewDrawingWithData(NewFolder(), "FCT", "<Name><l2>Pumpe</l2><l3>Pump</l3></Name>"))
+        Try
+            Dim intRows As Integer
+            WhenShown(Of frm_ProjectSettings)(Sub(dlg)
+                                                  dlg.chkGridTrueForAllPages.Checked = True
+                                                  dlg.txtGridX.Text = "10"
+                                                  dlg.txtGridY.Text = "20"
+                                                  dlg.usbProjSettings.PerfomClick("btnProjLanguage")
+                                                  dlg.oUserLangBox1.btnNewRow.PerformClick()
+                                                  intRows = dlg.oUserLangBox1.dgvLanguage.Rows.Count
+                                                  ' Ticking English in the grid.
+                                                  dlg.oUserLangBox1.strActiveLangID = "l3"
+                                                  dlg.btOK.PerformClick()
+                                              End Sub)
+            Panel(oApp).mniProjectProperties.PerformClick()
+            Assert.Equal(3, intRows)
+            Dim strProject As String = oApp.VisioApp.ActiveDocument.DocumentSheet.Cells("Prop.ProjData").Formula
+            Assert.Contains("<language active=""""l3"""">", strProject)
+            Assert.Contains("l4", oApp.oActiveProject.oUserDefinedProjSettings.colLanguages.Select(Function(l) l.strLangID))
+            Assert.Contains("<XYOrigin X=""""10"""" Y=""""20"""">", strProject)
+            Assert.Equal("Pump", oApp.VisioApp.ActiveDocument.Pages(1).Shapes(1).Text)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeletingALanguageAsksAndRemovesItsTextsButKeepsTheActiveOne()
+        Dim oApp As clsApplication = StartWithLanguage(NewDrawingWithData(NewFolder(), "FCT", "<Name><l2>Pumpe</l2><l3>Pump</l3></Name>"))
+        Try
+            Dim intRows As Integer
+            WhenShown(Of frm_ProjectSettings)(Sub(dlg)
+                                                  dlg.usbProjSettings.PerfomClick("btnProjLanguage")
+                                                  Dim dgv As DataGridView = dlg.oUserLangBox1.dgvLanguage
+                                                  ' The active language (l2) is not deleted, and nothing is asked.
+                                                  dgv.CurrentCell = dgv.Rows(0).Cells(1)
+                                                  dlg.oUserLangBox1.btnDelRow.PerformClick()
+                                                  ' English goes; a language added before it stays (under Mono the grid can't lose its current last row).
+                                                  dlg.oUserLangBox1.btnNewRow.PerformClick()
+                                                  WhenShown(Of frm_MessageBox)(Sub(msg) msg.DialogResult = DialogResult.Yes)
+                                                  dgv.CurrentCell = dgv.Rows(1).Cells(1)
+                                                  dlg.oUserLangBox1.btnDelRow.PerformClick()
+                                                  intRows = dgv.Rows.Count
+                                                  dlg.btOK.PerformClick()
+                                              End Sub)
+            Panel(oApp).mniProjectProperties.PerformClick()
+            Assert.Equal(2, intRows)
+            Assert.DoesNotContain("l3", oApp.oActiveProject.oUserDefinedProjSettings.colLanguages.Select(Function(l) l.strLangID))
+            Dim strShape As String = StoredXml(oApp.VisioApp.ActiveDocument.Pages(1).Shapes(1))
+            Assert.Contains("<l2>Pumpe</l2>", strShape)
+            Assert.DoesNotContain("<l3>", strShape)
+            Assert.Equal("Pumpe", oApp.VisioApp.ActiveDocument.Pages(1).Shapes(1).Text)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ProgramOptionsAreSavedAndResetToTheDefaults()
+        Dim oApp As clsApplication = StartAddIn(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FUN"))
+        Dim strFile As String = Path.Combine(Application.UserAppDataPath, "LORMEFENAppUdSettings.xml")
+        Try
+            Dim blnDefault As Boolean = New Settings.myAppSettings().blnAutoConsecutNumber
+            WhenShown(Of frm_ProgramOptions)(Sub(dlg)
+                                                 dlg.usbOptionButtonBar.PerfomClick("btnView")
+                                                 dlg.chkAutoNum.Checked = Not blnDefault
+                                                 dlg.btOK.PerformClick()
+                                             End Sub)
+            Panel(oApp).mniProgramSettings.PerformClick()
+            Assert.Contains(String.Format("<blnAutoConsecutNumber>{0}</blnAutoConsecutNumber>", (Not blnDefault).ToString.ToLower), File.ReadAllText(strFile))
+            Assert.Equal("btnView", mySet.strLastSelectedOptionButton)
+
+            Dim blnAfterReset As Boolean = Not blnDefault
+            WhenShown(Of frm_ProgramOptions)(Sub(dlg)
+                                                 dlg.usbOptionButtonBar.PerfomClick("btnGeneral")
+                                                 dlg.btnLoadStandardSettings.PerformClick()
+                                                 blnAfterReset = dlg.chkAutoNum.Checked
+                                                 dlg.btCancel.PerformClick()
+                                             End Sub)
+            Panel(oApp).mniProgramSettings.PerformClick()
+            Assert.Equal(blnDefault, blnAfterReset)
+            Assert.Equal(blnDefault, mySet.blnAutoConsecutNumber)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CheckForUpdatesIsLockedInTheTrialAndStartsTheUpdaterWithItsCommandLine()
+        Dim oApp As clsApplication = StartAddIn(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FUN"))
+        Dim strFolder As String = Path.GetDirectoryName(GetType(clsApplication).Assembly.Location)
+        Dim strUpdater As String = Path.Combine(strFolder, "CalreRo.exe")
+        Dim strArgsFile As String = Path.Combine(NewFolder(), "args.txt")
+        Dim strOldPath As String = mySet.strUpdatePath
+        Try
+            Dim blnEnabled As Boolean = True
+            WhenShown(Of frm_ProgramOptions)(Sub(dlg)
+                                                 blnEnabled = dlg.btnCheckUpdates.Enabled OrElse dlg.chkAutomUpdateCheck.Enabled
+                                                 dlg.btCancel.PerformClick()
+                                             End Sub)
+            Panel(oApp).mniProgramSettings.PerformClick()
+            Assert.False(blnEnabled)
+
+            ' Past the licence check (as the button does with a full licence): the updater beside the add-in
+            ' gets url, architecture, key, version and the manual flag. Here it only writes them down.
+            File.WriteAllText(strUpdater, "#!/bin/sh" & vbLf & "echo ""$@"" > '" & strArgsFile & "'" & vbLf)
+            Process.Start("chmod", "+x " & strUpdater).WaitForExit()
+            mySet.strUpdatePath = "http://127.0.0.1:1/[architecture]/currentversion.xml"
+            oApp.CheckForUpdates(True)
+            Dim datEnd As Date = Now.AddSeconds(5)
+            Do While Not File.Exists(strArgsFile) AndAlso Now < datEnd
+                Pump(100)
+            Loop
+            Assert.Equal(String.Format("http://127.0.0.1:1/[architecture]/currentversion.xml {0}  {1} True", If(Environment.Is64BitProcess, "x64", "x86"),
+                                       GetType(clsApplication).Assembly.GetName().Version), File.ReadAllText(strArgsFile).Trim())
+        Finally
+            mySet.strUpdatePath = strOldPath
+            File.Delete(strUpdater)
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EscapeClosesADialogAndF1ShowsTheFieldHelp()
+        Dim oApp As clsApplication = StartAddIn(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FUN"))
+        Try
+            Dim strTitle As String = Nothing
+            Dim blnClosed As Boolean
+            WhenShown(Of frm_Renumber)(Sub(dlg)
+                                           AddHandler dlg.FormClosed, Sub() blnClosed = True
+                                           dlg.Location = New Drawing.Point(123, 45)
+                                           PressKey(dlg.txtIncrement, "OnHelpRequested", New HelpEventArgs(Drawing.Point.Empty))
+                                           strTitle = dlg.TT1.Title
+                                           PressKey(dlg.txtIncrement, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+                                       End Sub)
+            Panel(oApp).mniRenumber.PerformClick()
+            Assert.Equal(GetFieldHelp("txtIncrement")(0), strTitle)
+            Assert.NotEqual("", strTitle)
+            Assert.True(blnClosed)
+            Assert.Equal(New Drawing.Point(123, 45), mySet.sdpfrm_RenumberLocation)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    ''' <summary>Delivers a key event to the control as the window system does.</summary>
+    Private Shared Sub PressKey(ctl As Control, strOnEvent As String, e As EventArgs)
+        GetType(Control).GetMethod(strOnEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {e})
+    End Sub
+
 End Class
 
 ''' <summary>Helpers of the dialog and report tests: drawings with stored shape data, driving modal dialogs.</summary>

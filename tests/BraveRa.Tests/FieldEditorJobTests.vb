@@ -4,80 +4,218 @@ Imports Visio = Microsoft.Office.Interop.Visio
 ''' <summary>H: the field editors the panel shows for a selected shape.</summary>
 Public Class FieldEditorJobTests
 
+    ''' <summary>Raises a control's protected event method (OnKeyDown, OnDoubleClick...) as the user's key or mouse would.</summary>
     Private Shared Sub Raise(ctl As Control, strOn As String, e As EventArgs)
         GetType(Control).GetMethod(strOn, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
     End Sub
 
+    ''' <summary>Starts on a new drawing with the given shapes and ticks the project's first content language
+    ''' (as Project properties, OK does), so multilingual fields can be written.</summary>
+    Private Shared Function StartWithLanguage(strFile As String) As clsApplication
+        Dim oApp As clsApplication = LifecycleJobTests.StartWorking(strFile)
+        oApp.oActiveProject.strActiveLang = oApp.oActiveProject.oUserDefinedProjSettings.colLanguages(0).strLangID
+        Return oApp
+    End Function
+
+    Private Shared Function Shapes(oApp As clsApplication) As List(Of clsShape)
+        Return oApp.oActiveProject.oActiveDocument.oActivePage.colShapes.Values.Cast(Of clsShape)().OrderBy(Function(s) s.ID).ToList()
+    End Function
+
+    Private Shared Sub SelectShape(oShape As clsShape)
+        oShape.oDoc.oVisioWin.Select(oShape.shaVisShape, Visio.VisSelectArgs.visSelect)
+    End Sub
+
+    Private Shared Function StoredXml(oShape As clsShape) As String
+        Return If(oShape.shaVisShape.CellExists("Prop.data1", 0) <> 0, oShape.shaVisShape.Cells("Prop.data1").Formula, "")
+    End Function
+
     <Fact>
-    Public Sub Explore()
-        Dim oApp As clsApplication = LifecycleJobTests.StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN", "FUN", "FUN"))
+    Public Sub TextFieldEditIsStoredOnDeselectAndNamesTheShape()
+        Dim oApp As clsApplication = StartWithLanguage(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN"))
         Try
-            Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
-            Dim oWin As Visio.Window = oDoc.oVisioWin
-            oApp.oActiveProject.strActiveLang = oApp.oActiveProject.oUserDefinedProjSettings.colLanguages(0).strLangID
-            Console.WriteLine("active " & oApp.oActiveProject.strActiveLang)
-            Dim shapes = oDoc.oActivePage.colShapes.Values.Cast(Of clsShape)().OrderBy(Function(s) s.ID).ToList()
-            Dim oMun As clsShape = shapes(0)
-            shapes(1).colShapeFields.GetShapeField("Index").Value = "20"
-            shapes(1).colShapeFields.GetShapeField("Name").Value = "Fill"
-            shapes(2).colShapeFields.GetShapeField("Index").Value = "10"
-            shapes(2).colShapeFields.GetShapeField("Name").Value = "Drain"
+            Dim oMun As clsShape = Shapes(oApp)(0)
+            SelectShape(oMun)
+            Dim oShortName As clsShapeFieldTextBox = CType(oMun.colShapeFields.GetShapeField("ShortName"), clsShapeFieldTextBox)
+            Dim oName As clsShapeFieldTextBox = CType(oMun.colShapeFields.GetShapeField("Name"), clsShapeFieldTextBox)
+            Assert.Same(oMun.oDoc.oAddonMainForm.tscMainContainer.ContentPanel, oShortName.FieldControl.Parent)
 
-            ' auto text
-            oWin.Select(oMun.shaVisShape, 2)
-            Pump()
-            Dim auto As clsShapeFieldAutoTextbox = CType(oMun.colShapeFields.GetShapeField("Contents"), clsShapeFieldAutoTextbox)
-            CType(auto.FieldControl.Controls.Find("btnUpdate", True)(0), Button).PerformClick()
-            Console.WriteLine("auto [" & auto.Value & "] text " & oMun.shaVisShape.Text)
-            oWin.DeselectAll()
-            Pump(100)
-            Console.WriteLine("stored " & oMun.shaVisShape.Cells("Prop.data1").Formula)
+            ' Typed into the field, then the next field is clicked.
+            oShortName.FieldControl.TextBox1.Focus()
+            oShortName.FieldControl.Text = "Pumps"
+            oName.FieldControl.TextBox1.Focus()
+            oName.FieldControl.Text = "Pump group"
+            oShortName.FieldControl.TextBox1.Focus()
+            Assert.Equal("Pump group", oMun.shaVisShape.Text)
+            Assert.Equal("", StoredXml(oMun))
 
-            ' translation window
-            oWin.Select(oMun.shaVisShape, 2)
-            Pump()
-            oDoc.oAddonMainForm.mniTranslform.PerformClick()
-            Pump()
-            Dim trans As frm_Translation = Application.OpenForms.OfType(Of frm_Translation)().FirstOrDefault()
-            Console.WriteLine("trans " & (trans IsNot Nothing))
-            Dim nameFld As clsShapeFieldTextBox = CType(oMun.colShapeFields.GetShapeField("Name"), clsShapeFieldTextBox)
-            nameFld.FieldControl.Text = "Pumps"
-            nameFld.FieldControl.TextBox1.Focus()
-            Pump(100)
-            Console.WriteLine("trans text [" & trans.utxtTranslationText.Text & "] info " & trans.txtInfoMessage.Visible)
-            oWin.DeselectAll()
-            Pump(100)
+            oMun.oDoc.oVisioWin.DeselectAll()
+            Assert.Null(oShortName.FieldControl)
+            Assert.Contains("<ShortName>Pumps</ShortName>", StoredXml(oMun))
+            Assert.Contains("Pump group", StoredXml(oMun))
+            Assert.Equal("MUN.Pumps", oMun.shaVisShape.Name)
         Finally
             CloseAll(oApp)
         End Try
     End Sub
 
     <Fact>
-    Public Sub Explore2()
+    Public Sub UpdateButtonWritesTheFunctionsOfThePageIntoTheAutoTextField()
+        Dim oApp As clsApplication = StartWithLanguage(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN", "FUN", "FUN"))
+        Try
+            Dim lst As List(Of clsShape) = Shapes(oApp)
+            lst(1).colShapeFields.GetShapeField("Index").Value = "20"
+            lst(1).colShapeFields.GetShapeField("Name").Value = "Fill"
+            lst(2).colShapeFields.GetShapeField("Index").Value = "10"
+            lst(2).colShapeFields.GetShapeField("Name").Value = "Drain"
+            SelectShape(lst(0))
+            Dim oContents As clsShapeFieldAutoTextbox = CType(lst(0).colShapeFields.GetShapeField("Contents"), clsShapeFieldAutoTextbox)
+            CType(oContents.FieldControl.Controls.Find("btnUpdate", True)(0), Button).PerformClick()
+
+            Dim strExpected As String = "Funktionen:" & vbLf & "10" & vbTab & "Drain" & vbLf & "20" & vbTab & "Fill" & vbLf
+            Assert.Equal(strExpected, oContents.FieldControl.Text.Replace(vbCr, ""))
+            lst(0).oDoc.oVisioWin.DeselectAll()
+            Assert.Contains(strExpected, StoredXml(lst(0)).Replace(vbCr, ""))
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ComboChoiceIsStoredOnDeselectAndShownAgain()
         Dim oApp As clsApplication = LifecycleJobTests.StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT"))
         Try
-            Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
-            Dim oWin As Visio.Window = oDoc.oVisioWin
-            Dim oFct As clsShape = oDoc.oActivePage.colShapes.Values.Cast(Of clsShape)().First()
-            oWin.Select(oFct.shaVisShape, 2)
-            Pump()
-            Dim cmb As clsShapeFieldCombobox = CType(oFct.colShapeFields.GetShapeField("Status"), clsShapeFieldCombobox)
-            Console.WriteLine("items " & cmb.FieldControl.ComboBox.Items.Count & " sel " & cmb.FieldControl.ComboBox.SelectedIndex & " text " & cmb.FieldControl.ComboBox.Text)
-            cmb.FieldControl.ComboBox.SelectedIndex = 2
-            Console.WriteLine("value " & cmb.Value)
-            Dim grid As clsShapeFieldEditableGrid = CType(oFct.colShapeFields.GetShapeField("Descriptions"), clsShapeFieldEditableGrid)
-            Console.WriteLine("rows " & grid.FieldControl.DataGrid1.RowCount)
-            Raise(grid.FieldControl.DataGrid1, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-            Console.WriteLine("rows " & grid.FieldControl.DataGrid1.RowCount & " cols " & grid.FieldControl.DataGrid1.ColumnCount)
-            grid.FieldControl.DataGrid1.Rows(0).Cells(2).Value = "first line"
+            Dim oFct As clsShape = Shapes(oApp)(0)
+            Dim oWin As Visio.Window = oFct.oDoc.oVisioWin
+            Dim oStatus As clsShapeFieldCombobox = CType(oFct.colShapeFields.GetShapeField("Status"), clsShapeFieldCombobox)
+
+            ' Showing the list is no choice.
+            SelectShape(oFct)
             oWin.DeselectAll()
-            Pump(100)
-            Console.WriteLine("stored " & oFct.shaVisShape.Cells("Prop.data1").Formula)
-            oWin.Select(oFct.shaVisShape, 2)
-            Pump()
-            Console.WriteLine("again " & cmb.FieldControl.ComboBox.Text & " rows " & grid.FieldControl.DataGrid1.RowCount)
+            Assert.DoesNotContain("Status>", StoredXml(oFct))
+
+            SelectShape(oFct)
+            oStatus.FieldControl.ComboBox.SelectedIndex = oStatus.FieldControl.ComboBox.FindStringExact("in Arbeit")
+            oWin.DeselectAll()
+            Assert.Contains("<Status>in Arbeit</Status>", StoredXml(oFct))
+
+            SelectShape(oFct)
+            Assert.Equal("in Arbeit", oStatus.FieldControl.ComboBox.Text)
         Finally
             CloseAll(oApp)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub EnterInTheGridAddsARowWhoseTextIsStored()
+        Dim strFile As String = NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT")
+        Dim oApp As clsApplication = StartWithLanguage(strFile)
+        Try
+            Dim oFct As clsShape = Shapes(oApp)(0)
+            SelectShape(oFct)
+            Dim oGrid As DataGridView = CType(oFct.colShapeFields.GetShapeField("Descriptions"), clsShapeFieldEditableGrid).FieldControl.DataGrid1
+            Assert.Equal(0, oGrid.RowCount)
+            Raise(oGrid, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Assert.Equal(1, oGrid.RowCount)
+            oGrid.Rows(0).Cells("Description").Value = "Pumps water"
+            oFct.oDoc.oVisioWin.DeselectAll()
+            Assert.Contains("Pumps water", StoredXml(oFct))
+            oFct.oDoc.oVisioDoc.Save()
+        Finally
+            CloseAll(oApp)
+        End Try
+
+        ' Opened again, the grid shows the stored row.
+        oApp = StartWithLanguage(strFile)
+        Try
+            Dim oFct As clsShape = Shapes(oApp)(0)
+            SelectShape(oFct)
+            Dim oGrid As DataGridView = CType(oFct.colShapeFields.GetShapeField("Descriptions"), clsShapeFieldEditableGrid).FieldControl.DataGrid1
+            Assert.Equal(1, oGrid.RowCount)
+            Assert.Equal("Pumps water", oGrid.Rows(0).Cells("Description").Value)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TickedRowOfTheRelatedListIsStoredWithTheShape()
+        ' The PST shape lies on the FCT shape and refers to it, whose descriptions it picks from (language l2 is the project's first).
+        Dim strFile As String = NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT", "PST")
+        Dim oHost As New Visio.Application
+        Dim oVisDoc As Visio.Document = oHost.Documents.Open(strFile)
+        Dim oPage As Visio.Page = oVisDoc.Pages(1)
+        For Each kv In {({1, "<Shape><Descriptions><A1 Sort=""1""><Description><l2>Pumps water</l2></Description></A1><A2 Sort=""2""><Description><l2>Stops</l2></Description></A2></Descriptions></Shape>"}),
+                        ({2, String.Format("<Shape><Descriptions Relation=""{0}|{1}"" /></Shape>", oPage.ID, oPage.Shapes(1).ID)})}
+            Dim oShape As Visio.Shape = oPage.Shapes(CInt(kv(0)))
+            oShape.AddNamedRow(Visio.VisSectionIndices.visSectionProp, "data1", 0)
+            oShape.Cells("Prop.data1").Formula = """" & CStr(kv(1)).Replace("""", """""") & """"
+        Next
+        oPage.Shapes(2).Cells("PinX").Formula = oPage.Shapes(1).Cells("PinX").Formula
+        oVisDoc.Save()
+        oVisDoc.Close()
+
+        Dim oApp As clsApplication = StartWithLanguage(strFile)
+        Try
+            Dim oPst As clsShape = Shapes(oApp)(1)
+            SelectShape(oPst)
+            Dim oControl As clsUserMainSelEditGrid = CType(oPst.colShapeFields.GetShapeField("Descriptions"), clsShapeFieldSelEditableGrid).FieldControl
+            Dim oGrid As DataGridView = oControl.DataGrid1
+            Assert.Equal(2, oGrid.RowCount)
+            Assert.Equal("Stops", oGrid.Rows(1).Cells("Description").Value)
+            GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oGrid, {New DataGridViewCellEventArgs(oControl.intSelectionColumnIndex, 1)})
+            oPst.oDoc.oVisioWin.DeselectAll()
+            Assert.Contains("<A2 Sel=""""True"""">", StoredXml(oPst))
+            Assert.DoesNotContain("<A1", StoredXml(oPst))
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickOnTheCaptionOfARelatedFieldSelectsTheRelatedShape()
+        ' The FUN shape lies in the MUN shape: its field MUN refers to it.
+        Dim strFile As String = NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN", "FUN")
+        Dim oHost As New Visio.Application
+        Dim oVisDoc As Visio.Document = oHost.Documents.Open(strFile)
+        Dim oFunShape As Visio.Shape = oVisDoc.Pages(1).Shapes(2)
+        oFunShape.AddNamedRow(Visio.VisSectionIndices.visSectionProp, "data1", 0)
+        oFunShape.Cells("Prop.data1").Formula = String.Format("""<Shape><MUN Relation=""""{0}|{1}"""" /></Shape>""", oVisDoc.Pages(1).ID, oVisDoc.Pages(1).Shapes(1).ID)
+        oVisDoc.Save()
+        oVisDoc.Close()
+
+        Dim oApp As clsApplication = LifecycleJobTests.StartWorking(strFile)
+        Try
+            Dim lst As List(Of clsShape) = Shapes(oApp)
+            SelectShape(lst(1))
+            Dim oMunField As clsShapeFieldTextBox = CType(lst(1).colShapeFields.GetShapeField("MUN"), clsShapeFieldTextBox)
+            Raise(oMunField.FieldControl.Controls.Find("lblCaption", True)(0), "OnDoubleClick", EventArgs.Empty)
+            Dim oSelection As Visio.Selection = lst(0).oDoc.oVisioWin.Selection
+            Assert.Equal(1, oSelection.Count)
+            Assert.Same(lst(0).shaVisShape, oSelection(1))
+            Assert.Same(lst(0), lst(0).oDoc.oActiveShape)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FocusedFieldShowsInTheTranslationWindow()
+        Dim oApp As clsApplication = StartWithLanguage(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN"))
+        Try
+            Dim oMun As clsShape = Shapes(oApp)(0)
+            oMun.colShapeFields.GetShapeField("Name").Value = "Pump group"
+            SelectShape(oMun)
+            oMun.oDoc.oAddonMainForm.mniTranslform.PerformClick()
+            Pump()
+            Dim frm As frm_Translation = Application.OpenForms.OfType(Of frm_Translation)().Single()
+            CType(oMun.colShapeFields.GetShapeField("Name"), clsShapeFieldTextBox).FieldControl.TextBox1.Focus()
+            Assert.Equal("Pump group", frm.utxtTranslationText.Text)
+            CType(oMun.colShapeFields.GetShapeField("ShortName"), clsShapeFieldTextBox).FieldControl.TextBox1.Focus()
+            Assert.Equal("", frm.utxtTranslationText.Text)
+            Assert.Equal(GetText(14), frm.txtInfoMessage.Text)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
 End Class

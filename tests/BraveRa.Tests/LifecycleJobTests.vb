@@ -74,23 +74,13 @@ Public Class LifecycleJobTests
         NewDrawing(strFolder, "Master.vsdx", "REP", "FCT")
         Dim strPart As String = NewPart(strFolder, "Part.vsdx", "FUN")
         NewPart(strFolder, "Other.vsdx")
-        Dim strMessage As String = Nothing
-        Dim tim As New Timer With {.Interval = 50}
-        AddHandler tim.Tick, Sub()
-                                 Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
-                                 If box Is Nothing Then Exit Sub
-                                 tim.Dispose()
-                                 strMessage = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
-                                 box.Close()
-                             End Sub
-        tim.Start()
+        Dim strMessage As Func(Of String) = WindowJobTests.CloseNextMessage()
         Dim oApp As clsApplication = StartWorking(strPart)
         Try
             Dim oProject As clsProject = CType(oApp.colProjects.Values.Cast(Of Object)().Single(), clsProject)
             Assert.Equal({"Master.vsdx"}, oProject.colDocuments.Values.Cast(Of clsDocument)().Select(Function(d) d.strVisioDocName).ToArray())
-            Assert.Equal(modLocalization.GetText(32), strMessage)
+            Assert.Equal(modLocalization.GetText(32), strMessage())
         Finally
-            tim.Dispose()
             CloseAll(oApp)
         End Try
     End Sub
@@ -220,4 +210,29 @@ Public Class LifecycleJobTests
         End Try
     End Sub
 
+End Class
+Public Class LifecycleExplore
+    <Fact>
+    Public Sub Explore()
+        Dim strFolder As String = NewFolder()
+        Dim strMaster As String = NewDrawing(strFolder, "Master.vsdx", "REP", "FCT")
+        Dim strPart As String = LifecycleJobTests.NewPart(strFolder, "Part.vsdx", "FUN")
+        Dim oApp As clsApplication = LifecycleJobTests.StartWorking(strMaster, strPart)
+        Try
+            Dim oProject As clsProject = oApp.oActiveProject
+            Console.WriteLine("docs " & oProject.colDocuments.Count)
+            Dim oMaster As clsDocument = oProject.oMasterDoc
+            oMaster.oVisioDoc.SaveAs(Path.Combine(strFolder, "Renamed.vsdx"))
+            Dim oPart = oProject.colDocuments.GetDocumentByName("Part.vsdx")
+            Console.WriteLine("projdoc " & oPart.oVisioDoc.DocumentSheet.Cells("User.ProjDoc").ResultStr(0))
+            ' B11 close master
+            Dim strAsked As Func(Of String) = LifecycleJobTests.AnswerNextQuestion(DialogResult.Yes)
+            Dim frm As Form = Application.OpenForms.Cast(Of Form)().First(Function(f) f.GetType().Name = "DrawingForm" AndAlso f.Text.Contains("Renamed"))
+            frm.Close()
+            Pump(800)
+            Console.WriteLine("asked " & strAsked() & " docs " & oApp.VisioApp.Documents.Count & " projects " & oApp.colProjects.Count)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
 End Class

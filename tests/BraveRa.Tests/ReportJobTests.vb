@@ -38,9 +38,10 @@ Public Class ReportJobTests
             Dim strStrings As String = PartText(strFile, "xl/sharedStrings.xml")
             Dim strSheet As String = PartText(strFile, "xl/worksheets/sheet1.xml")
             Assert.Contains("Nummer / Number", strStrings)
-            ' Ordered by Index: Pump (10) in row 2, Valve (20) in row 3.
-            Assert.Matches("r=""A2""[^>]*><x:v>10<.*r=""A3""[^>]*><x:v>20<", strSheet)
+            ' Ordered by Index: Pump (10) in row 2, its description in C3, Valve (20) in row 4.
+            Assert.Matches("r=""A2""[^>]*><x:v>10<.*r=""C3"".*r=""A4""[^>]*><x:v>20<", strSheet)
             Assert.True(strStrings.IndexOf("Pump") < strStrings.IndexOf("Valve"), strStrings)
+            Assert.Contains("Pump text", strStrings)
         Finally
             CloseAll(oApp)
         End Try
@@ -55,8 +56,9 @@ Public Class ReportJobTests
                     dlg.rbtAllPages.Checked = True
                     dlg.btnCreate.PerformClick()
                 End Sub)
-            Dim strText As String = Text.RegularExpressions.Regex.Replace(PartText(strFile, "word/document.xml"), "<[^>]+>", "|")
-            Assert.Matches("10\|+Pump.*20\|+Valve", strText)
+            Dim strText As String = String.Join("|", Text.RegularExpressions.Regex.Matches(PartText(strFile, "word/document.xml"), "<w:t[^>]*>([^<]*)</w:t>").
+                                                   Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value))
+            Assert.Equal("Funktionen / Functions|10|Pump|Pump text|20|Valve|Valve text", strText)
         Finally
             CloseAll(oApp)
         End Try
@@ -64,7 +66,10 @@ Public Class ReportJobTests
 
     <Fact>
     Public Sub TranslationImportStoresTheValuesInTheShapes()
-        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "Pump", "Valve"))
+        ' Pump's description row and Valve's name (a shape without rows) are stored on different paths.
+        Dim oApp As clsApplication = StartWithLanguage(NewDrawingWithData(NewFolder(), "FCT",
+            "<Index>10</Index><Name><l2>Pump</l2></Name><Descriptions><A1 Sort=""1""><Description><l2>Pump text</l2></Description></A1></Descriptions>",
+            "<Index>20</Index><Name><l2>Valve</l2></Name>"))
         Try
             Dim strFile As String = CreateReport(Of frm_ExcelReport)(Panel(oApp).mniExcelExport, "Excel.Application",
                 Sub(dlg)
@@ -76,7 +81,7 @@ Public Class ReportJobTests
                 Dim oEntry As ZipArchiveEntry = oZip.GetEntry("xl/sharedStrings.xml")
                 Dim strXml As String
                 Using sr As New StreamReader(oEntry.Open())
-                    strXml = sr.ReadToEnd().Replace(">Pump<", ">Pump EN<").Replace(">Valve<", ">Valve EN<")
+                    strXml = sr.ReadToEnd().Replace(">Pump text<", ">Pump text EN<").Replace(">Valve<", ">Valve EN<")
                 End Using
                 oEntry.Delete()
                 Using sw As New StreamWriter(oZip.CreateEntry("xl/sharedStrings.xml").Open())
@@ -93,7 +98,7 @@ Public Class ReportJobTests
             CaptureOutput(Sub() dlgImport.btnImport.PerformClick())
 
             Dim strStored As String = String.Join("", oApp.VisioApp.ActiveDocument.Pages(1).Shapes.Cast(Of Microsoft.Office.Interop.Visio.Shape).Select(Function(s) StoredXml(s)))
-            Assert.Contains("<l2>Pump</l2><l3>Pump EN</l3>", strStored)
+            Assert.Contains("<Description><l2>Pump text</l2><l3>Pump text EN</l3></Description>", strStored)
             Assert.Contains("<l2>Valve</l2><l3>Valve EN</l3>", strStored)
         Finally
             CloseAll(oApp)

@@ -98,7 +98,7 @@ Public Class myAppSettings
         End Set
     End Property
 
-    Dim _strLastSelectedPageOptionButton As String = "btnPageProp"
+    Dim _strLastSelectedPageOptionButton As String = "btnPageProps"
     Public Property strLastSelectedPageOptionButton As String
         Get
             Return _strLastSelectedPageOptionButton
