@@ -143,11 +143,13 @@ Public Class DialogJobTests
             WhenShown(Of frm_ProgramOptions)(Sub(dlg)
                                                  dlg.usbOptionButtonBar.PerfomClick("btnView")
                                                  dlg.chkAutoNum.Checked = Not blnDefault
+                                                 dlg.cmbLanguages.SelectedIndex = Array.IndexOf(AvailableLanguages, "en")
                                                  dlg.btOK.PerformClick()
                                              End Sub)
             Panel(oApp).mniProgramSettings.PerformClick()
             Assert.Contains(String.Format("<blnAutoConsecutNumber>{0}</blnAutoConsecutNumber>", (Not blnDefault).ToString.ToLower), File.ReadAllText(strFile))
             Assert.Equal("btnView", mySet.strLastSelectedOptionButton)
+            Assert.Equal("File", Panel(oApp).mniFile.Text)
 
             Dim blnAfterReset As Boolean = Not blnDefault
             WhenShown(Of frm_ProgramOptions)(Sub(dlg)
@@ -159,6 +161,7 @@ Public Class DialogJobTests
             Panel(oApp).mniProgramSettings.PerformClick()
             Assert.Equal(blnDefault, blnAfterReset)
             Assert.Equal(blnDefault, mySet.blnAutoConsecutNumber)
+            Assert.Equal("Datei", Panel(oApp).mniFile.Text)
         Finally
             CloseAll(oApp)
         End Try

@@ -36,6 +36,10 @@ Public Class LifecycleJobTests
         Return Function() strAsked
     End Function
 
+    Private Shared Function AllControls(ctl As Control) As IEnumerable(Of Control)
+        Return ctl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
     Private Shared Function ShapeOfType(oDoc As clsDocument, strType As String) As clsShape
         Return oDoc.oActivePage.colShapes.Values.Cast(Of clsShape)().First(Function(s) s.oShapetype.strName = strType)
     End Function
@@ -210,29 +214,85 @@ Public Class LifecycleJobTests
         End Try
     End Sub
 
-End Class
-Public Class LifecycleExplore
     <Fact>
-    Public Sub Explore()
+    Public Sub SavingTheMasterUnderANewNameRenamesItInItsDrawings()
         Dim strFolder As String = NewFolder()
-        Dim strMaster As String = NewDrawing(strFolder, "Master.vsdx", "REP", "FCT")
-        Dim strPart As String = LifecycleJobTests.NewPart(strFolder, "Part.vsdx", "FUN")
-        Dim oApp As clsApplication = LifecycleJobTests.StartWorking(strMaster, strPart)
+        Dim oApp As clsApplication = StartWorking(NewDrawing(strFolder, "Master.vsdx", "REP", "FCT"), NewPart(strFolder, "Part.vsdx", "FUN"))
         Try
             Dim oProject As clsProject = oApp.oActiveProject
-            Console.WriteLine("docs " & oProject.colDocuments.Count)
-            Dim oMaster As clsDocument = oProject.oMasterDoc
-            oMaster.oVisioDoc.SaveAs(Path.Combine(strFolder, "Renamed.vsdx"))
-            Dim oPart = oProject.colDocuments.GetDocumentByName("Part.vsdx")
-            Console.WriteLine("projdoc " & oPart.oVisioDoc.DocumentSheet.Cells("User.ProjDoc").ResultStr(0))
-            ' B11 close master
-            Dim strAsked As Func(Of String) = LifecycleJobTests.AnswerNextQuestion(DialogResult.Yes)
-            Dim frm As Form = Application.OpenForms.Cast(Of Form)().First(Function(f) f.GetType().Name = "DrawingForm" AndAlso f.Text.Contains("Renamed"))
-            frm.Close()
-            Pump(800)
-            Console.WriteLine("asked " & strAsked() & " docs " & oApp.VisioApp.Documents.Count & " projects " & oApp.colProjects.Count)
+            oProject.oMasterDoc.oVisioDoc.SaveAs(Path.Combine(strFolder, "Renamed.vsdx"))
+            Dim oPart As clsDocument = oProject.colDocuments.GetDocumentByName("Part.vsdx")
+            Assert.Equal("Renamed.vsdx", oPart.oVisioDoc.DocumentSheet.Cells("User.ProjDoc").ResultStr(0))
         Finally
             CloseAll(oApp)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ClosingTheMasterOfAProjectAsksThenClosesAllItsDrawings()
+        Dim strFolder As String = NewFolder()
+        Dim oApp As clsApplication = StartWorking(NewDrawing(strFolder, "Master.vsdx", "REP", "FCT"), NewPart(strFolder, "Part.vsdx", "FUN"))
+        Try
+            ' As a person closes the master's drawing window.
+            Dim frmMaster As Form = Application.OpenForms.Cast(Of Form)().First(Function(f) f.GetType().Name = "DrawingForm" AndAlso f.Text.Contains("Master"))
+            Dim strAsked As Func(Of String) = AnswerNextQuestion(DialogResult.No)
+            frmMaster.Close()
+            Pump(500)
+            Assert.Equal("frmCloseWholeProject", strAsked())
+            Assert.Equal(2, oApp.VisioApp.Documents.Count)
+
+            strAsked = AnswerNextQuestion(DialogResult.Yes)
+            frmMaster.Close()
+            Pump(500)
+            Assert.Equal("frmCloseWholeProject", strAsked())
+            Assert.Equal(0, oApp.VisioApp.Documents.Count)
+            Assert.Equal(0, oApp.colProjects.Count)
+            Assert.Null(oApp.oActiveProject)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TextTypedIntoATypedShapeGivesWayToItsTextField()
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN"))
+        Try
+            Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
+            Dim oMun As clsShape = ShapeOfType(oDoc, "MUN")
+            oApp.oActiveProject.strActiveLang = oApp.oActiveProject.oUserDefinedProjSettings.colLanguages(0).strLangID
+            oMun.colShapeFields.GetShapeField("Name").Value = "Pump group"
+            oDoc.oVisioWin.Select(oMun.shaVisShape, Visio.VisSelectArgs.visSelect)
+
+            ' The host's "Text..." asks for the text; the person types and confirms.
+            Dim tim As New Timer With {.Interval = 50}
+            AddHandler tim.Tick, Sub()
+                                     Dim frm As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                                     If frm Is Nothing Then Exit Sub
+                                     tim.Dispose()
+                                     frm.Controls.OfType(Of TextBox)().First().Text = "typed"
+                                     CType(frm.AcceptButton, Button).PerformClick()
+                                 End Sub
+            tim.Start()
+            Dim frmDrawing As Form = Application.OpenForms.Cast(Of Form)().First(Function(f) f.GetType().Name = "DrawingForm")
+            AllControls(frmDrawing).OfType(Of Button)().First(Function(b) b.Text = "Text...").PerformClick()
+            Assert.Equal("Pump group", oMun.shaVisShape.Text)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LayerSettingIsCopiedToTheLayerOfTheSameNameOnEveryPage()
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT"))
+        Try
+            Dim oVisDoc As Visio.Document = oApp.oActiveProject.oActiveDocument.oVisioDoc
+            Dim oFirst As Visio.Layer = oVisDoc.Pages(1).Layers.Add("Pipes")
+            Dim oSecond As Visio.Layer = oVisDoc.Pages.Add().Layers.Add("Pipes")
+            oFirst.CellsC(Visio.VisCellIndices.visLayerLock).Formula = "1"
+            Assert.Equal("1", oSecond.CellsC(Visio.VisCellIndices.visLayerLock).Formula)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
 End Class

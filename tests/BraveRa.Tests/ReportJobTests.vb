@@ -129,4 +129,22 @@ Public Class ReportJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ReportPageRangeTakesSinglePagesAndSpans()
+        Dim oApp As clsApplication = StartAddIn(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT"))
+        Try
+            For i As Integer = 2 To 4
+                oApp.VisioApp.ActiveDocument.Pages.Add()
+            Next
+            Pump(100)
+            Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
+            Dim pages As Func(Of String, String) = Function(strRange) String.Join(",", New clsReport(Nothing, "", strRange, oApp.oActiveProject).PageSet(oDoc).Select(Function(p) p.vpaVisPage.Index).OrderBy(Function(i) i))
+            Assert.Equal("1,3,4", pages("1;3-4"))
+            Assert.Equal("1,2,3,4", pages("all"))
+            Assert.Equal(oDoc.oActivePage.vpaVisPage.Index.ToString, pages("current"))
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
 End Class
