@@ -59,8 +59,59 @@ Friend Module AddInHost
         Loop While Now < datEnd
     End Sub
 
-    ''' <summary>Closes the host's documents and every form left open, so the next test starts clean.</summary>
+    ''' <summary>Raises a control's protected event method (OnKeyDown, OnDoubleClick...) as the user's key or mouse would.</summary>
+    Friend Sub Raise(ctl As Control, strOn As String, e As EventArgs)
+        ctl.GetType().GetMethod(strOn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(ctl, {e})
+    End Sub
+
+    Private ReadOnly colWatchers As New List(Of Timer)
+
+    ''' <summary>Runs the action on the first open form that fits as soon as something has shown it, also modally.</summary>
+    Friend Sub WhenShown(fits As Func(Of Form, Boolean), action As Action(Of Form))
+        Dim tim As New Timer With {.Interval = 50}
+        AddHandler tim.Tick, Sub()
+                                 Dim frm As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) fits(f) AndAlso f.Visible)
+                                 If frm Is Nothing Then Exit Sub
+                                 colWatchers.Remove(tim)
+                                 tim.Dispose()
+                                 action(frm)
+                             End Sub
+        colWatchers.Add(tim)
+        tim.Start()
+    End Sub
+
+    Friend Sub WhenShown(Of T As Form)(action As Action(Of T))
+        WhenShown(Function(f) TypeOf f Is T, Sub(f) action(CType(f, T)))
+    End Sub
+
+    ''' <summary>Closes the next message box (MsgBox, MessageBox.Show) and returns its text.</summary>
+    Friend Function CloseNextMessage() As Func(Of String)
+        Dim strText As String = Nothing
+        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm",
+                  Sub(box)
+                      strText = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                      box.Close()
+                  End Sub)
+        Return Function() strText
+    End Function
+
+    ''' <summary>Answers the next question box (frm_MessageBox) with the given button and returns its message name.</summary>
+    Friend Function AnswerNextQuestion(oResult As DialogResult) As Func(Of String)
+        Dim strAsked As String = Nothing
+        WhenShown(Of frm_MessageBox)(Sub(frm)
+                                         strAsked = frm.Name
+                                         frm.DialogResult = oResult
+                                     End Sub)
+        Return Function() strAsked
+    End Function
+
+    ''' <summary>Closes the host's documents, every form left open and every watcher still waiting, so the next
+    ''' test starts clean.</summary>
     Friend Sub CloseAll(oApp As clsApplication)
+        For Each tim As Timer In colWatchers.ToList()
+            tim.Dispose()
+        Next
+        colWatchers.Clear()
         If oApp IsNot Nothing Then
             oApp.StopRunning()
             For Each oDoc As Visio.Document In oApp.VisioApp.Documents.Cast(Of Visio.Document).ToList()

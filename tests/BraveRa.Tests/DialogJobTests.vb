@@ -211,9 +211,9 @@ Public Class DialogJobTests
             WhenShown(Of frm_Renumber)(Sub(dlg)
                                            AddHandler dlg.FormClosed, Sub() blnClosed = True
                                            dlg.Location = New Drawing.Point(123, 45)
-                                           PressKey(dlg.txtIncrement, "OnHelpRequested", New HelpEventArgs(Drawing.Point.Empty))
+                                           Raise(dlg.txtIncrement, "OnHelpRequested", New HelpEventArgs(Drawing.Point.Empty))
                                            strTitle = dlg.TT1.Title
-                                           PressKey(dlg.txtIncrement, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+                                           Raise(dlg.txtIncrement, "OnKeyDown", New KeyEventArgs(Keys.Escape))
                                        End Sub)
             Panel(oApp).mniRenumber.PerformClick()
             Assert.Equal(GetFieldHelp("txtIncrement")(0), strTitle)
@@ -225,27 +225,10 @@ Public Class DialogJobTests
         End Try
     End Sub
 
-    ''' <summary>Delivers a key event to the control as the window system does.</summary>
-    Private Shared Sub PressKey(ctl As Control, strOnEvent As String, e As EventArgs)
-        GetType(Control).GetMethod(strOnEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {e})
-    End Sub
-
 End Class
 
 ''' <summary>Helpers of the dialog and report tests: drawings with stored shape data, driving modal dialogs.</summary>
 Friend Module DialogHost
-
-    ''' <summary>Runs the action on the open form of type T as soon as something (a menu) has shown it, also modally.</summary>
-    Friend Sub WhenShown(Of T As Form)(action As Action(Of T))
-        Dim tim As New Timer With {.Interval = 50}
-        AddHandler tim.Tick, Sub()
-                                 Dim frm As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                 If frm Is Nothing OrElse Not frm.Visible Then Exit Sub
-                                 tim.Dispose()
-                                 action(frm)
-                             End Sub
-        tim.Start()
-    End Sub
 
     Friend Function Panel(oApp As clsApplication) As frm_LORMEFENMain
         Return oApp.oActiveProject.oActiveDocument.oAddonMainForm

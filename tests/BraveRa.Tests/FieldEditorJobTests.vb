@@ -1,13 +1,7 @@
-Imports System.Reflection
 Imports Visio = Microsoft.Office.Interop.Visio
 
 ''' <summary>H: the field editors the panel shows for a selected shape.</summary>
 Public Class FieldEditorJobTests
-
-    ''' <summary>Raises a control's protected event method (OnKeyDown, OnDoubleClick...) as the user's key or mouse would.</summary>
-    Private Shared Sub Raise(ctl As Control, strOn As String, e As EventArgs)
-        GetType(Control).GetMethod(strOn, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
-    End Sub
 
     ''' <summary>Starts on a new drawing with the given shapes and ticks the project's first content language
     ''' (as Project properties, OK does), so multilingual fields can be written.</summary>
@@ -162,7 +156,7 @@ Public Class FieldEditorJobTests
             Dim oGrid As DataGridView = oControl.DataGrid1
             Assert.Equal(2, oGrid.RowCount)
             Assert.Equal("Stops", oGrid.Rows(1).Cells("Description").Value)
-            GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oGrid, {New DataGridViewCellEventArgs(oControl.intSelectionColumnIndex, 1)})
+            Raise(oGrid, "OnCellClick", New DataGridViewCellEventArgs(oControl.intSelectionColumnIndex, 1))
             oPst.oDoc.oVisioWin.DeselectAll()
             Assert.Contains("<A2 Sel=""""True"""">", StoredXml(oPst))
             Assert.DoesNotContain("<A1", StoredXml(oPst))

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Microsoft.Win32
 Imports Visio = Microsoft.Office.Interop.Visio
 
@@ -17,7 +16,7 @@ Public Class LicenceJobTests
 
     Private Shared Sub TypeKeys(ctl As Control, ParamArray keys() As Keys)
         For Each k As Keys In keys
-            GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New KeyEventArgs(k)})
+            Raise(ctl, "OnKeyDown", New KeyEventArgs(k))
         Next
     End Sub
 
@@ -77,7 +76,7 @@ Public Class LicenceJobTests
 
             Panel(oApp).mniAbout.PerformClick()
             Assert.True(frm.Visible)
-            GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.lblClose, {EventArgs.Empty})
+            Raise(frm.lblClose, "OnClick", EventArgs.Empty)
             Assert.False(frm.Visible)
         Finally
             CloseAll(oApp)
@@ -95,7 +94,7 @@ Public Class LicenceJobTests
             Assert.True(frm.grpProduktActivation.Visible And frm.btnRegisterCancel.Visible)
             frm.txtLicenceOwnder.Text = "Tester"
             frm.txtLicenceKey.Text = "0123-4567-89AB-CDEF"
-            Dim strMessage As Func(Of String) = WindowJobTests.CloseNextMessage()
+            Dim strMessage As Func(Of String) = CloseNextMessage()
             frm.btnActivate.PerformClick()
             Assert.Equal(GetText(25), strMessage())
             Assert.True(frm.Visible)
@@ -176,7 +175,7 @@ Public Class LicenceJobTests
             frm.btnClearMessages.PerformClick()
             Assert.Equal("", frm.txtMessages.Text)
 
-            Dim strMessage As Func(Of String) = WindowJobTests.CloseNextMessage()
+            Dim strMessage As Func(Of String) = CloseNextMessage()
             frm.btnDebugMessage.PerformClick()
             Assert.Equal("l2", strMessage())
 

@@ -21,21 +21,6 @@ Public Class LifecycleJobTests
         Return strFile
     End Function
 
-    ''' <summary>Answers the next question box (frm_MessageBox) with the given button and returns its message name.</summary>
-    Friend Shared Function AnswerNextQuestion(oResult As DialogResult) As Func(Of String)
-        Dim strAsked As String = Nothing
-        Dim tim As New Timer With {.Interval = 50}
-        AddHandler tim.Tick, Sub()
-                                 Dim frm As frm_MessageBox = Application.OpenForms.OfType(Of frm_MessageBox)().FirstOrDefault()
-                                 If frm Is Nothing OrElse Not frm.Visible Then Exit Sub
-                                 tim.Dispose()
-                                 strAsked = frm.Name
-                                 frm.DialogResult = oResult
-                             End Sub
-        tim.Start()
-        Return Function() strAsked
-    End Function
-
     Private Shared Function AllControls(ctl As Control) As IEnumerable(Of Control)
         Return ctl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
@@ -78,7 +63,7 @@ Public Class LifecycleJobTests
         NewDrawing(strFolder, "Master.vsdx", "REP", "FCT")
         Dim strPart As String = NewPart(strFolder, "Part.vsdx", "FUN")
         NewPart(strFolder, "Other.vsdx")
-        Dim strMessage As Func(Of String) = WindowJobTests.CloseNextMessage()
+        Dim strMessage As Func(Of String) = CloseNextMessage()
         Dim oApp As clsApplication = StartWorking(strPart)
         Try
             Dim oProject As clsProject = CType(oApp.colProjects.Values.Cast(Of Object)().Single(), clsProject)

@@ -1,24 +1,8 @@
-Imports System.Reflection
 Imports Visio = Microsoft.Office.Interop.Visio
 
 ''' <summary>D: the Display menu and the toolbars; I: the three docked windows; G: the hidden OBRODOR menu, made
 ''' visible in the test as the developer key on the intro form does.</summary>
 Public Class WindowJobTests
-
-    ''' <summary>Closes the next message box and returns its text.</summary>
-    Friend Shared Function CloseNextMessage() As Func(Of String)
-        Dim strText As String = Nothing
-        Dim tim As New Timer With {.Interval = 50}
-        AddHandler tim.Tick, Sub()
-                                 Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
-                                 If box Is Nothing Then Exit Sub
-                                 tim.Dispose()
-                                 strText = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-                                 box.Close()
-                             End Sub
-        tim.Start()
-        Return Function() strText
-    End Function
 
     Private Shared Function Shapes(oApp As clsApplication) As List(Of clsShape)
         Return oApp.oActiveProject.oActiveDocument.oActivePage.colShapes.Values.Cast(Of clsShape)().OrderBy(Function(s) s.ID).ToList()
@@ -102,8 +86,8 @@ Public Class WindowJobTests
             Assert.True(grid.Rows(0).Cells(1).Style.Font.Bold)
 
             grid.CurrentCell = grid.Rows(1).Cells(1)
-            Dim strAsked As Func(Of String) = LifecycleJobTests.AnswerNextQuestion(DialogResult.Yes)
-            GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {EventArgs.Empty})
+            Dim strAsked As Func(Of String) = AnswerNextQuestion(DialogResult.Yes)
+            Raise(grid, "OnDoubleClick", EventArgs.Empty)
             Pump()
             Assert.EndsWith(enmMessageType.OpenConnectedDocument.ToString(), strAsked())
             Assert.Equal(2, oApp.oActiveProject.colDocuments.Count)

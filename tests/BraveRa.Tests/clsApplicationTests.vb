@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Visio = Microsoft.Office.Interop.Visio
 
 ''' <summary>What the application object does on the host's events (A3/A4 after start, B16 marker), K3: the licence on a
@@ -38,19 +37,9 @@ Public Class clsApplicationTests
             Assert.Equal(30, oLicence.mintTrialDaysRemaining)
             Assert.Equal(Date.Now.Day & "." & Date.Now.Month & "." & Date.Now.Year, oLicence.TrialBegin)
 
-            Dim strMessage As String = Nothing
-            Dim tim As New Timer With {.Interval = 100}
-            AddHandler tim.Tick, Sub()
-                                     Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
-                                     If box Is Nothing Then Exit Sub
-                                     tim.Stop()
-                                     strMessage = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-                                     box.Close()
-                                 End Sub
-            tim.Start()
+            Dim strMessage As Func(Of String) = CloseNextMessage()
             Assert.False(oLicence.AuthorizeComp("Tester", "0123-4567-89AB-CDEF"))
-            tim.Dispose()
-            Assert.Equal(modLocalization.GetText(25), strMessage)
+            Assert.Equal(modLocalization.GetText(25), strMessage())
             Assert.False(New clsLicence(oApp).FullVersion)
             Assert.Equal("", oLicence.strRegCode)
         Finally
