@@ -90,7 +90,7 @@ Namespace Microsoft.Office.Interop.Visio
             End Set
         End Property
 
-        ''' <summary>State flags (VisWindowStates); the visible flag shows or hides the window's form.</summary>
+        ''' <summary>State flags (VisWindowStates); the visible or the normal flag shows the window's form, else it is hidden.</summary>
         Public Property WindowState As Integer
             Get
                 Return _intState
@@ -98,7 +98,7 @@ Namespace Microsoft.Office.Interop.Visio
             Set(value As Integer)
                 _intState = value
                 If Form Is Nothing Then Return
-                Form.Visible = (value And VisWindowStates.visWSVisible) <> 0 OrElse Type = VisWinTypes.visDrawing
+                Form.Visible = (value And (VisWindowStates.visWSVisible Or VisWindowStates.visWSNormal)) <> 0 OrElse Type = VisWinTypes.visDrawing
                 If Type = VisWinTypes.visDrawing Then
                     Form.WindowState = If((value And VisWindowStates.visWSMaximized) <> 0, FormWindowState.Maximized,
                                           If((value And VisWindowStates.visWSMinimized) <> 0, FormWindowState.Minimized, FormWindowState.Normal))
@@ -111,7 +111,7 @@ Namespace Microsoft.Office.Interop.Visio
                 Return Form IsNot Nothing AndAlso Form.Visible
             End Get
             Set(value As Boolean)
-                WindowState = If(value, _intState Or VisWindowStates.visWSVisible, _intState And Not VisWindowStates.visWSVisible)
+                WindowState = If(value, _intState Or VisWindowStates.visWSVisible, _intState And Not (VisWindowStates.visWSVisible Or VisWindowStates.visWSNormal))
             End Set
         End Property
 
@@ -461,8 +461,9 @@ Namespace Microsoft.Office.Interop.Visio
             End Try
         End Sub
 
+        ''' <summary>A key typed in the add-in's form reaches it only when the add-in claims it; the host keeps the others.</summary>
         Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
-            If oWindow.oParent IsNot Nothing AndAlso oWindow.oParent.OnKeystroke(&H100, e.KeyValue) Then e.Handled = False
+            If oWindow.oParent IsNot Nothing Then e.SuppressKeyPress = Not oWindow.oParent.OnKeystroke(&H100, e.KeyValue)
             MyBase.OnKeyDown(e)
         End Sub
 

@@ -280,4 +280,42 @@ Public Class LifecycleJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub KeyTypedInThePanelReachesItsField()
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN"))
+        Try
+            Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
+            Dim oMun As clsShape = ShapeOfType(oDoc, "MUN")
+            oDoc.oVisioWin.Select(oMun.shaVisShape, Visio.VisSelectArgs.visSelect)
+            Dim txt As TextBox = CType(oMun.colShapeFields.GetShapeField("ShortName"), clsShapeFieldTextBox).FieldControl.TextBox1
+            txt.Text = "Pumps"
+            txt.Select(0, 0)
+            ' Delete pressed in the field, as the message loop hands it to the focused text box.
+            Dim msg As Message = Message.Create(txt.Handle, &H100, New IntPtr(Keys.Delete), IntPtr.Zero)
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(txt, {msg})
+            Assert.Equal("umps", txt.Text)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MinimizedPanelAndDockedWindowAreRestored()
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT"))
+        Try
+            Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
+            oDoc.oAddonMainForm.tsbShapeBuilder.PerformClick()
+            Dim winDocked As Visio.Window = oDoc.oAddonMainForm.ovfrm_ShapeBuilder.ovWin
+            ' The state the host gives a minimized add-in window; the mouse button is up.
+            oDoc.winAddonWindow.WindowState = 134217744
+            winDocked.WindowState = 134217744
+            Pump()
+            Assert.Equal(Visio.VisWindowStates.visWSNormal, CType(oDoc.winAddonWindow.WindowState, Visio.VisWindowStates))
+            Assert.True(oDoc.winAddonWindow.Visible)
+            Assert.Equal(134217760, winDocked.WindowState)
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
 End Class
