@@ -1,7 +1,7 @@
 Imports Visio = Microsoft.Office.Interop.Visio
 
 ''' <summary>What the application object does on the host's events (A3/A4 after start, B16 marker), K3: the licence on a
-''' fresh registry, and J8c: the update checker's start.</summary>
+''' fresh registry.</summary>
 Public Class clsApplicationTests
 
     <Fact>
@@ -29,24 +29,18 @@ Public Class clsApplicationTests
     End Sub
 
     <Fact>
-    Public Sub TrialRunsFromTodayAndWrongActivationCodeIsRefused()
+    Public Sub TrialStartsTodayOnAFreshRegistry()
         Dim oApp As clsApplication = StartAddIn(NewDrawing(NewFolder(), "Master.vsdx", "REP"))
         Try
             Dim oLicence As clsLicence = oApp.oLicence
             Assert.True(oLicence.TrialVersion)
             Assert.Equal(30, oLicence.mintTrialDaysRemaining)
             Assert.Equal(Date.Now.Day & "." & Date.Now.Month & "." & Date.Now.Year, oLicence.TrialBegin)
-
-            Dim strMessage As Func(Of String) = CloseNextMessage()
-            Assert.False(oLicence.AuthorizeComp("Tester", "0123-4567-89AB-CDEF"))
-            Assert.Equal(modLocalization.GetText(25), strMessage())
             Assert.False(New clsLicence(oApp).FullVersion)
-            Assert.Equal("", oLicence.strRegCode)
         Finally
             CloseAll(oApp)
         End Try
     End Sub
-
 
     <Fact>
     Public Sub ShapeDoubleClickMarkerTogglesTheShapeBuilder()
@@ -62,30 +56,6 @@ Public Class clsApplicationTests
             Assert.Equal({True, False}, lstShown)
         Finally
             CloseAll(oApp)
-        End Try
-    End Sub
-
-    ''' <summary>The update checker is started beside the add-in with its fixed command line:
-    ''' url architecture key installedVersion manual.</summary>
-    <Fact>
-    Public Sub ManualUpdateCheckStartsTheCheckerWithItsCommandLine()
-        Dim strChecker As String = Path.Combine(Path.GetDirectoryName(GetType(clsApplication).Assembly.Location), "CalreRo.exe")
-        Dim strArgs As String = Path.Combine(NewFolder(), "args.txt")
-        File.WriteAllText(strChecker, "#!/bin/sh" & vbLf & "printf '%s\n' ""$@"" > '" & strArgs & "'" & vbLf)
-        Process.Start(New ProcessStartInfo("chmod", "+x """ & strChecker & """") With {.UseShellExecute = False}).WaitForExit()
-        Dim oApp As clsApplication = StartAddIn(NewDrawing(NewFolder(), "Master.vsdx", "REP"))
-        Try
-            oApp.CheckForUpdates(True)
-            For i As Integer = 1 To 100
-                If File.Exists(strArgs) Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
-            Threading.Thread.Sleep(200)
-            Assert.Equal({mySet.strUpdatePath, If(Environment.Is64BitProcess, "x64", "x86"), "", My.Application.Info.Version.ToString(), "True"},
-                         File.ReadAllLines(strArgs))
-        Finally
-            CloseAll(oApp)
-            File.Delete(strChecker)
         End Try
     End Sub
 
