@@ -50,6 +50,26 @@ Friend Module AddInHost
         Return oStarter.LORMEFENApplication
     End Function
 
+    ''' <summary>Starts the add-in and goes on past the splash as "Continue trial" does, so host events count.</summary>
+    Friend Function StartWorking(ParamArray strDrawings() As String) As clsApplication
+        Dim oApp As clsApplication = StartAddIn(strDrawings)
+        oApp.oProgress.Deactivate()
+        Return oApp
+    End Function
+
+    ''' <summary>Starts working with the project's first content language (l2) active, as ticking it in Project
+    ''' properties does, so multilingual fields can be written.</summary>
+    Friend Function StartWithLanguage(strFile As String) As clsApplication
+        Dim oApp As clsApplication = StartWorking(strFile)
+        oApp.oActiveProject.strActiveLang = "l2"
+        Return oApp
+    End Function
+
+    ''' <summary>The typed shapes of the active page, in the order of their IDs.</summary>
+    Friend Function Shapes(oApp As clsApplication) As List(Of clsShape)
+        Return oApp.oActiveProject.oActiveDocument.oActivePage.colShapes.Values.Cast(Of clsShape)().OrderBy(Function(s) s.ID).ToList()
+    End Function
+
     ''' <summary>Lets the message loop run, so that timers and queued events come through.</summary>
     Friend Sub Pump(Optional intMilliseconds As Integer = 300)
         Dim datEnd As Date = Now.AddMilliseconds(intMilliseconds)

@@ -260,13 +260,6 @@ Friend Module DialogHost
             "<Descriptions><A1 Sort=""1""><Description><l2>{1} text</l2></Description></A1></Descriptions>", (i + 1) * 10, s)).ToArray())
     End Function
 
-    ''' <summary>Starts the add-in with the project's first content language (l2) active, as ticked in the project settings.</summary>
-    Friend Function StartWithLanguage(strFile As String) As clsApplication
-        Dim oApp As clsApplication = StartAddIn(strFile)
-        oApp.oActiveProject.strActiveLang = "l2"
-        Return oApp
-    End Function
-
     Friend Function CaptureOutput(action As Action) As String
         Dim oOld As TextWriter = Console.Out
         Dim sw As New StringWriter

@@ -3,18 +3,6 @@ Imports Visio = Microsoft.Office.Interop.Visio
 ''' <summary>H: the field editors the panel shows for a selected shape.</summary>
 Public Class FieldEditorJobTests
 
-    ''' <summary>Starts on a new drawing with the given shapes and ticks the project's first content language
-    ''' (as Project properties, OK does), so multilingual fields can be written.</summary>
-    Private Shared Function StartWithLanguage(strFile As String) As clsApplication
-        Dim oApp As clsApplication = LifecycleJobTests.StartWorking(strFile)
-        oApp.oActiveProject.strActiveLang = oApp.oActiveProject.oUserDefinedProjSettings.colLanguages(0).strLangID
-        Return oApp
-    End Function
-
-    Private Shared Function Shapes(oApp As clsApplication) As List(Of clsShape)
-        Return oApp.oActiveProject.oActiveDocument.oActivePage.colShapes.Values.Cast(Of clsShape)().OrderBy(Function(s) s.ID).ToList()
-    End Function
-
     Private Shared Sub SelectShape(oShape As clsShape)
         oShape.oDoc.oVisioWin.Select(oShape.shaVisShape, Visio.VisSelectArgs.visSelect)
     End Sub
@@ -76,7 +64,7 @@ Public Class FieldEditorJobTests
 
     <Fact>
     Public Sub ComboChoiceIsStoredOnDeselectAndShownAgain()
-        Dim oApp As clsApplication = LifecycleJobTests.StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT"))
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT"))
         Try
             Dim oFct As clsShape = Shapes(oApp)(0)
             Dim oWin As Visio.Window = oFct.oDoc.oVisioWin
@@ -177,7 +165,7 @@ Public Class FieldEditorJobTests
         oVisDoc.Save()
         oVisDoc.Close()
 
-        Dim oApp As clsApplication = LifecycleJobTests.StartWorking(strFile)
+        Dim oApp As clsApplication = StartWorking(strFile)
         Try
             Dim lst As List(Of clsShape) = Shapes(oApp)
             SelectShape(lst(1))

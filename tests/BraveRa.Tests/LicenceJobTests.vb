@@ -87,7 +87,7 @@ Public Class LicenceJobTests
     ''' try; cancelling goes on with the trial.</summary>
     <Fact>
     Public Sub ActivationRefusesAWrongCodeAndCancelGoesOnWithTheTrial()
-        Dim oApp As clsApplication = LifecycleJobTests.StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP"))
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP"))
         Try
             Panel(oApp).mniRegister.PerformClick()
             Dim frm As frm_LORMEFENIntro = Intro(oApp)
@@ -196,7 +196,7 @@ Public Class LicenceJobTests
     ''' marking selects the master shapes nothing refers to; the grid import fills the master's descriptions.</summary>
     <Fact>
     Public Sub AddOnToolsCleanArrangeAlignMarkAndImport()
-        Dim oApp As clsApplication = LifecycleJobTests.StartWorking(AddonDrawing(NewFolder()))
+        Dim oApp As clsApplication = StartWorking(AddonDrawing(NewFolder()))
         oApp.oActiveProject.strActiveLang = "l2"
         Try
             Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument

@@ -3,13 +3,6 @@ Imports Visio = Microsoft.Office.Interop.Visio
 ''' <summary>A and B: the add-in's lifecycle and what it does on the host's events.</summary>
 Public Class LifecycleJobTests
 
-    ''' <summary>Starts the add-in and goes on past the splash as "Continue trial" does, so host events count.</summary>
-    Friend Shared Function StartWorking(ParamArray strDrawings() As String) As clsApplication
-        Dim oApp As clsApplication = StartAddIn(strDrawings)
-        oApp.oProgress.Deactivate()
-        Return oApp
-    End Function
-
     ''' <summary>A STD drawing of the project of Master.vsdx in the same folder (User.ProjDoc).</summary>
     Friend Shared Function NewPart(strFolder As String, strName As String, ParamArray strShapeTypes() As String) As String
         Dim strFile As String = NewDrawing(strFolder, strName, "STD", strShapeTypes)

@@ -4,16 +4,6 @@ Imports Visio = Microsoft.Office.Interop.Visio
 ''' visible in the test as the developer key on the intro form does.</summary>
 Public Class WindowJobTests
 
-    Private Shared Function Shapes(oApp As clsApplication) As List(Of clsShape)
-        Return oApp.oActiveProject.oActiveDocument.oActivePage.colShapes.Values.Cast(Of clsShape)().OrderBy(Function(s) s.ID).ToList()
-    End Function
-
-    Private Shared Function StartWorkingWithLanguage(strFile As String) As clsApplication
-        Dim oApp As clsApplication = LifecycleJobTests.StartWorking(strFile)
-        oApp.oActiveProject.strActiveLang = "l2"
-        Return oApp
-    End Function
-
     <Fact>
     Public Sub TranslationWindowShowsTheFieldInTheLanguageChosenInItsCombo()
         Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "Pumpe"))
@@ -40,7 +30,7 @@ Public Class WindowJobTests
 
     <Fact>
     Public Sub ShapeBuilderTypesTheSelectedPlainShapeAndLeavesTypedOnes()
-        Dim oApp As clsApplication = StartWorkingWithLanguage(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT", ""))
+        Dim oApp As clsApplication = StartWithLanguage(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT", ""))
         Try
             Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
             Dim frmPanel As frm_LORMEFENMain = Panel(oApp)
@@ -123,7 +113,7 @@ Public Class WindowJobTests
 
     <Fact>
     Public Sub PreviousAndNextSelectTheShapesSelectedBefore()
-        Dim oApp As clsApplication = StartWorkingWithLanguage(NewFctDrawing(NewFolder(), "A", "B"))
+        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "A", "B"))
         Try
             Dim lst As List(Of clsShape) = Shapes(oApp)
             Dim oWin As Visio.Window = lst(0).oDoc.oVisioWin
