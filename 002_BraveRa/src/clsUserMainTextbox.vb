@@ -67,8 +67,6 @@ Partial Friend Class clsUserMainTextbox
     End Sub
 
     Private Sub clsUserMainTextbox_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
-        ' clsUserMainTextboxUpdate lays itself out; its button does not exist yet while this part is built.
-        If TypeOf Me Is clsUserMainTextboxUpdate Then Exit Sub
         ResizeMe()
     End Sub
 

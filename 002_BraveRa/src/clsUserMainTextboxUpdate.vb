@@ -4,6 +4,8 @@ Partial Friend Class clsUserMainTextboxUpdate
     Public Event event_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
 
     Friend Overrides Sub ResizeMe()
+        ' The base part is laid out before the button exists.
+        If btnUpdate Is Nothing Then Exit Sub
         With Me
             ' With the caption on top, the frame starts at the caption line and keeps its height.
             If .CaptionPos = enmPosition.top Then
