@@ -29,14 +29,7 @@ Namespace Microsoft.Office.Interop.Visio
         ''' <summary>By 1-based index or by name.</summary>
         Default Public ReadOnly Property Item(Index As Object) As Document
             Get
-                If TypeOf Index Is String Then
-                    For Each oDoc In colDocuments
-                        If String.Equals(oDoc.Name, CStr(Index), StringComparison.OrdinalIgnoreCase) OrElse
-                           String.Equals(oDoc.FullName, CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return oDoc
-                    Next
-                    Throw New ArgumentException("Document not found: " & CStr(Index))
-                End If
-                Return colDocuments(CInt(Index) - 1)
+                Return ByIndexOrName(colDocuments, Index, Function(d) {d.Name, d.FullName}, "Document not found: " & CStr(Index))
             End Get
         End Property
 
@@ -322,13 +315,7 @@ Namespace Microsoft.Office.Interop.Visio
         ''' <summary>By 1-based index or by name.</summary>
         Default Public ReadOnly Property Item(Index As Object) As Page
             Get
-                If TypeOf Index Is String Then
-                    For Each oPage In colPages
-                        If String.Equals(oPage.Name, CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return oPage
-                    Next
-                    Throw New ArgumentException("Page not found: " & CStr(Index))
-                End If
-                Return colPages(CInt(Index) - 1)
+                Return ByIndexOrName(colPages, Index, Function(p) {p.Name}, "Page not found: " & CStr(Index))
             End Get
         End Property
 
@@ -600,5 +587,19 @@ Namespace Microsoft.Office.Interop.Visio
             oPage.Layers.Remove(oRow)
         End Sub
     End Class
+
+    Friend Module ItemLookup
+        ''' <summary>The collections' Item: by 1-based index, or by one of an object's names (case-insensitive);
+        ''' a missing name throws as the host does.</summary>
+        Friend Function ByIndexOrName(Of T)(col As List(Of T), Index As Object, names As Func(Of T, String()), strNotFound As String) As T
+            If TypeOf Index Is String Then
+                For Each o As T In col
+                    If names(o).Any(Function(n) String.Equals(n, CStr(Index), StringComparison.OrdinalIgnoreCase)) Then Return o
+                Next
+                Throw New ArgumentException(strNotFound)
+            End If
+            Return col(CInt(Index) - 1)
+        End Function
+    End Module
 
 End Namespace

@@ -372,13 +372,7 @@ Namespace Microsoft.Office.Interop.Visio
         ''' <summary>By 1-based index or by name.</summary>
         Default Public ReadOnly Property Item(Index As Object) As Shape
             Get
-                If TypeOf Index Is String Then
-                    For Each oShape In colShapes
-                        If String.Equals(oShape.Name, CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return oShape
-                    Next
-                    Throw New ArgumentException("Object name not found.")
-                End If
-                Return colShapes(CInt(Index) - 1)
+                Return ByIndexOrName(colShapes, Index, Function(o) {o.Name}, "Object name not found.")
             End Get
         End Property
 
