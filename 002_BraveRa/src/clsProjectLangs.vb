@@ -99,6 +99,7 @@ Friend Class clsProjectLangs
         If oNLang Is Nothing Then
             oNLang = AddNewLang(GetNextLangID())
             oNLang.xnoLangSettNode = NxmlLanguageNode
+            oNLang.strLangDesc = strGetLanguageName(oNLang.strLangShortName)
             Return oNLang
         End If
         Return Nothing
@@ -177,6 +178,7 @@ Friend Class clsProjectLangs
             Catch ex As Exception
 
             End Try
+            If ActiveLanguage() Is Nothing AndAlso Count > 0 Then strActiveLang = Me(0).strLangID
         Catch ex As Exception
             MessageBox.Show("Err_413" & Environment.NewLine & ex.Message.ToString)
         End Try
@@ -247,13 +249,13 @@ Friend Class clsProjectLangs
     End Function
 
     ''' <summary>
-    ''' IDs are "l" plus a number. The result is one above the highest number found and never below
-    ''' "l2". For example, l1 and l3 give "l4", and an empty list gives "l2". IDs whose remainder is
-    ''' not a number count as 0.
+    ''' IDs are "l" plus a number. The result is one above the highest number found. For example,
+    ''' l1 and l3 give "l4", and an empty list gives "l1". IDs whose remainder is not a number count
+    ''' as 0.
     ''' </summary>
     Friend Function GetNextLangID() As String
         Dim intLastLangID As Integer = 0
-        Dim intID As Integer = 1
+        Dim intID As Integer = 0
         For Each oCurLang As clsProjectLang In Me
             Try
                 intLastLangID = CInt(oCurLang.strLangID.Substring(1))

@@ -343,7 +343,7 @@ Friend Class clsShape
         For i = shaVisShape.RowCount(Visio.VisSectionIndices.visSectionProp) - 1 To 0 Step -1
             Try
                 Dim visRow As Visio.Row = shaVisShape.Section(Visio.VisSectionIndices.visSectionProp)(i)
-                If Not visRow.Name.Substring(0, "data".Length) = "data" Then
+                If Not Left(visRow.Name, "data".Length) = "data" Then
                     shaVisShape.DeleteRow(Visio.VisSectionIndices.visSectionProp, CType(visRow.Index, Short))
                 End If
             Catch ex As Exception

@@ -32,6 +32,8 @@ Friend Class clsShapeFieldCombobox
 		FieldControl.Top = oShape.intControlPosition
 		FieldControl.Caption = oShapeTypeField.Caption.strCaptText
 		Dim cmb As ComboBox = FieldControl.ComboBox
+		' Only the rows of the active program language are listed.
+		oShapeTypeField.Filter = "Lang = '" & strActiveProgramLanguage & "'"
 		cmb.DataSource = oShapeTypeField.mDV2
 		' The third column (index 2) of mDT2 supplies the displayed text.
 		cmb.DisplayMember = oShapeTypeField.mDT2.Columns(2).ColumnName

@@ -72,6 +72,9 @@ Public Class clsUserLangBox
         ' Setting an interim value forces the grid to reread the changed list. The unbound ticks
         ' are lost, so they are restored from strActiveLang.
         Me.dgvLanguage.DataSource = Nothing
+        ' The list tells no one of its changes: its position is brought within the shorter list
+        ' before the grid binds to it again.
+        CType(Me.BindingContext(oDataSource), CurrencyManager).Refresh()
         Me.dgvLanguage.DataSource = oDataSource
         Me.strActiveLangID = oDataSource.strActiveLang
     End Sub

@@ -445,7 +445,7 @@ Partial Friend Class clsUserMainEditableGrid
             ' Example: with 3 rows and row 1 holding order 7, the new row gets 8. With a single
             ' row the index stays 0, which is the new row itself. Its empty cell counts as 0 in
             ' the late-bound addition, so the new row gets 1.
-            If DataGrid1.RowCount > 1 Then intPrevRowIndex = DataGrid1.Rows.GetLastRow(DataGridViewElementStates.None) - 1
+            If DataGrid1.RowCount > 1 Then intPrevRowIndex = DataGrid1.RowCount - 2
             intNewRowSortOrderIndex = DataGrid1.Rows(intPrevRowIndex).Cells(intSortOrderColumnIndex).Value + 1
             '\\\\\\\\//////
             DataGrid1.Rows(e.RowIndex).Cells(intSortOrderColumnIndex).Value = intNewRowSortOrderIndex

@@ -84,8 +84,10 @@ Public Class frm_Master
                 Me.Close()
             End If
         End If
-        ' Any key press removes an open balloon tip, whether or not the form closes.
-        TT1.Destroy()
+        ' Any other key press removes an open balloon tip, whether or not the form closes. F1's own
+        ' tip stays: its HelpRequested may come before this handler, and showing a tip replaces the
+        ' one before.
+        If e.KeyCode <> Keys.F1 Then TT1.Destroy()
 
     End Sub
 

@@ -58,7 +58,7 @@ Public Class frm_MasterCopy
         Get
             On Error Resume Next
             If SelSourceProj IsNot Nothing Then
-                Dim oPage As clsPage = SelSourceProj.oActiveDocument.colPages.GetPage(cmbSourcePage.SelectedItem)
+                Dim oPage As clsPage = SelSourceProj.oActiveDocument.colPages.GetPage(CInt(cmbSourcePage.SelectedItem))
                 If oPage IsNot Nothing Then
                     Return oPage
                 End If
@@ -70,7 +70,7 @@ Public Class frm_MasterCopy
         Get
             On Error Resume Next
             If SelTargetProj IsNot Nothing Then
-                Dim oPage As clsPage = SelTargetProj.oActiveDocument.colPages.GetPage(cmbTargetPage.SelectedItem)
+                Dim oPage As clsPage = SelTargetProj.oActiveDocument.colPages.GetPage(CInt(cmbTargetPage.SelectedItem))
                 If oPage IsNot Nothing Then
                     Return oPage
                 End If
@@ -158,7 +158,7 @@ Public Class frm_MasterCopy
 
     Private Sub cmbSourcePage_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbSourcePage.SelectedIndexChanged
         If SelSourceProj IsNot Nothing Then
-            Dim oPage As clsPage = SelSourceProj.oActiveDocument.colPages.GetPage(cmbSourcePage.SelectedItem)
+            Dim oPage As clsPage = SelSourceProj.oActiveDocument.colPages.GetPage(CInt(cmbSourcePage.SelectedItem))
             If oPage IsNot Nothing Then
                 lblSourcePage.Text = oPage.vpaVisPage.Name
             End If
@@ -166,7 +166,7 @@ Public Class frm_MasterCopy
     End Sub
     Private Sub cmbTargetPage_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbTargetPage.SelectedIndexChanged
         If SelTargetProj IsNot Nothing Then
-            Dim oPage As clsPage = SelTargetProj.oActiveDocument.colPages.GetPage(cmbTargetPage.SelectedItem)
+            Dim oPage As clsPage = SelTargetProj.oActiveDocument.colPages.GetPage(CInt(cmbTargetPage.SelectedItem))
             If oPage IsNot Nothing Then
                 lblTargetPage.Text = oPage.vpaVisPage.Name
             End If

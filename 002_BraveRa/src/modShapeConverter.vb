@@ -26,8 +26,8 @@ Module modShapeConverter
         ' arrow state its action produces.
         oShape("Actions.1.Action").Formula = "IF(BeginArrow>0;IF(EndArrow>0;SETF(""BeginArrow"";13)+SETF(""EndArrow"";0);SETF(""BeginArrow"";0)+SETF(""EndArrow"";13));SETF(""BeginArrow"";13)+SETF(""EndArrow"";0))"
         oShape("Actions.2.Action").Formula = "IF(BeginArrow>0;IF(EndArrow>0;SETF(""BeginArrow"";0)+SETF(""EndArrow"";13);SETF(""BeginArrow"";13)+SETF(""Endarrow"";13));SETF(""EndArrow"";13)+SETF(""BeginArrow"";13))"
-        oShape("Actions.1").Formula = "IF(BeginArrow>0;IF(EndArrow>0;""left"";""right"");""left"")"
-        oShape("Actions.2").Formula = "IF(BeginArrow>0;IF(EndArrow>0;""right"";""both"");""both"")"
+        oShape("Actions.1.Menu").Formula = "IF(BeginArrow>0;IF(EndArrow>0;""left"";""right"");""left"")"
+        oShape("Actions.2.Menu").Formula = "IF(BeginArrow>0;IF(EndArrow>0;""right"";""both"");""both"")"
         oShape("SpLine").Formula = "-120%"
         oShape("TxtHeight").Formula = "     GUARD (Char.Size * 2 * Para.SpLine * (-1))"
         ' The old begin/end/both action rows are removed once the new actions are in place.

@@ -64,16 +64,16 @@ Namespace Microsoft.Office.Interop.Visio
             Dim intSeq As Integer = intMarkerSequence
             Dim frm As System.Windows.Forms.Form = If(oActiveWindow Is Nothing, Nothing, oActiveWindow.Form)
             If frm IsNot Nothing AndAlso frm.IsHandleCreated Then
-                frm.BeginInvoke(New Action(Sub() RaiseEvent MarkerEvent(Me, intSeq, ContextString)))
+                frm.BeginInvoke(New Action(Sub() HandlerAnswer.Raise(MarkerEventEvent, Me, intSeq, ContextString)))
             Else
-                RaiseEvent MarkerEvent(Me, intSeq, ContextString)
+                HandlerAnswer.Raise(MarkerEventEvent, Me, intSeq, ContextString)
             End If
             Return intSeq
         End Function
 
         ''' <summary>Closes every document without asking and ends the host's message loop.</summary>
         Public Sub Quit()
-            RaiseEvent BeforeQuit(Me)
+            HandlerAnswer.Raise(BeforeQuitEvent, Me)
             For Each oDoc As Document In Documents
                 oDoc.Close()
             Next
@@ -116,19 +116,19 @@ Namespace Microsoft.Office.Interop.Visio
 
         Friend Sub OnWindowActivated(oWin As Window)
             oActiveWindow = oWin
-            RaiseEvent WindowActivated(oWin)
+            HandlerAnswer.Raise(WindowActivatedEvent, oWin)
         End Sub
 
         Friend Sub OnDocumentCreated(oDoc As Document)
-            RaiseEvent DocumentCreated(oDoc)
+            HandlerAnswer.Raise(DocumentCreatedEvent, oDoc)
         End Sub
 
         Friend Sub OnDocumentOpened(oDoc As Document)
-            RaiseEvent DocumentOpened(oDoc)
+            HandlerAnswer.Raise(DocumentOpenedEvent, oDoc)
         End Sub
 
         Friend Sub OnBeforeDocumentClose(oDoc As Document)
-            RaiseEvent BeforeDocumentClose(oDoc)
+            HandlerAnswer.Raise(BeforeDocumentCloseEvent, oDoc)
         End Sub
 
         Friend Sub OnDocumentRenamed(oDoc As Document)

@@ -151,25 +151,25 @@ Namespace Microsoft.Office.Interop.Visio
 
         Public Sub Save()
             If strFullPath Is Nothing Then Throw New InvalidOperationException("The document has never been saved: use SaveAs.")
-            RaiseEvent BeforeDocumentSave(Me)
+            HandlerAnswer.Raise(BeforeDocumentSaveEvent, Me)
             Write(strFullPath)
-            RaiseEvent DocumentSaved(Me)
+            HandlerAnswer.Raise(DocumentSavedEvent, Me)
         End Sub
 
         Public Sub SaveAs(FileName As String)
-            RaiseEvent BeforeDocumentSaveAs(Me)
+            HandlerAnswer.Raise(BeforeDocumentSaveAsEvent, Me)
             Dim strFull As String = IO.Path.GetFullPath(LocalPath(FileName))
             Write(strFull)
             strFullPath = strFull
             strName = IO.Path.GetFileName(strFull)
             oApplication.OnDocumentRenamed(Me)
-            RaiseEvent DocumentSavedAs(Me)
+            HandlerAnswer.Raise(DocumentSavedAsEvent, Me)
         End Sub
 
         ''' <summary>Closes the document and its windows without asking (as the host's Close from code).</summary>
         Public Sub Close()
             If Not oApplication.Documents.colDocuments.Contains(Me) Then Return
-            RaiseEvent BeforeDocumentClose(Me)
+            HandlerAnswer.Raise(BeforeDocumentCloseEvent, Me)
             oApplication.OnBeforeDocumentClose(Me)
             oApplication.Documents.colDocuments.Remove(Me)
             oApplication.CloseWindowsOf(Me)
@@ -182,11 +182,11 @@ Namespace Microsoft.Office.Interop.Visio
 
         Friend Sub OnPageAdded(oPage As Page)
             Saved = False
-            RaiseEvent PageAdded(oPage)
+            HandlerAnswer.Raise(PageAddedEvent, oPage)
         End Sub
 
         Friend Sub OnBeforePageDelete(oPage As Page)
-            RaiseEvent BeforePageDelete(oPage)
+            HandlerAnswer.Raise(BeforePageDeleteEvent, oPage)
         End Sub
 
         ''' <summary>Backslashes of host-style paths become the local separator.</summary>
@@ -446,17 +446,17 @@ Namespace Microsoft.Office.Interop.Visio
 
         Friend Sub OnShapeAdded(oShape As Shape)
             oDocument.Saved = False
-            RaiseEvent ShapeAdded(oShape)
+            HandlerAnswer.Raise(ShapeAddedEvent, oShape)
             OnShapesChanged()
         End Sub
 
         Friend Sub OnBeforeShapeDelete(oShape As Shape)
             oDocument.Saved = False
-            RaiseEvent BeforeShapeDelete(oShape)
+            HandlerAnswer.Raise(BeforeShapeDeleteEvent, oShape)
         End Sub
 
         Friend Sub OnCellChanged(oCell As Cell)
-            RaiseEvent CellChanged(oCell)
+            HandlerAnswer.Raise(CellChangedEvent, oCell)
         End Sub
 
         Friend Function OnQueryCancelSelectionDelete(oSelection As Selection) As Boolean

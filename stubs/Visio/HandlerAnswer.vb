@@ -1,4 +1,5 @@
-' Stand-in for the host (Visio): the answer of the add-in's handlers to the host's Query... events.
+' Stand-in for the host (Visio): raising its events to the add-in's handlers, and their answer to the
+' host's Query... events.
 ' The host's events return a Boolean (True cancels). A Visual Basic event has no return value, so the
 ' handler functions reach the events through the compiler's relaxed Sub stubs; this finds the Function
 ' each stub calls and asks it for its answer.
@@ -8,21 +9,42 @@ Namespace Microsoft.Office.Interop.Visio
 
     Friend Module HandlerAnswer
 
-        ''' <summary>True when any handler answers True.</summary>
+        ''' <summary>True when any handler answers True; a handler that fails answers nothing.</summary>
         Friend Function Ask(handlers As [Delegate], arg As Object) As Boolean
             If handlers Is Nothing Then Return False
             Dim blnAnswer As Boolean = False
             For Each d As [Delegate] In handlers.GetInvocationList
                 Dim oTarget As Object = d.Target
                 Dim mi As MethodInfo = AnsweringMethod(d.Method, oTarget)
-                If mi Is Nothing Then
-                    d.DynamicInvoke(arg)
-                Else
-                    blnAnswer = blnAnswer Or CBool(mi.Invoke(If(mi.IsStatic, Nothing, oTarget), New Object() {arg}))
-                End If
+                Try
+                    If mi Is Nothing Then
+                        d.DynamicInvoke(arg)
+                    Else
+                        blnAnswer = blnAnswer Or CBool(mi.Invoke(If(mi.IsStatic, Nothing, oTarget), New Object() {arg}))
+                    End If
+                Catch ex As TargetInvocationException
+                    Report(ex)
+                End Try
             Next
             Return blnAnswer
         End Function
+
+        ''' <summary>Raises an event as the host calls its add-ins: each handler in turn; the error of one
+        ''' is printed to standard error and the host goes on.</summary>
+        Friend Sub Raise(handlers As [Delegate], ParamArray args As Object())
+            If handlers Is Nothing Then Return
+            For Each d As [Delegate] In handlers.GetInvocationList
+                Try
+                    d.DynamicInvoke(args)
+                Catch ex As TargetInvocationException
+                    Report(ex)
+                End Try
+            Next
+        End Sub
+
+        Private Sub Report(ex As TargetInvocationException)
+            Console.Error.WriteLine("Visio stand-in: an event handler failed: " & ex.InnerException.ToString)
+        End Sub
 
         ''' <summary>The method itself when it returns a Boolean, else the Boolean function its stub calls
         ''' (oTarget becomes the object that function belongs to).</summary>

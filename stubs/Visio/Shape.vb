@@ -257,12 +257,12 @@ Namespace Microsoft.Office.Interop.Visio
 
         Friend Sub OnCellChanged(oCell As Cell)
             If oDocument IsNot Nothing Then oDocument.Saved = False
-            RaiseEvent CellChanged(oCell)
+            HandlerAnswer.Raise(CellChangedEvent, oCell)
             If oPage IsNot Nothing Then oPage.OnCellChanged(oCell)
         End Sub
 
         Friend Sub OnExitedTextEdit()
-            RaiseEvent ShapeExitedTextEdit(Me)
+            HandlerAnswer.Raise(ShapeExitedTextEditEvent, Me)
         End Sub
 
         '--- Geometry (in inches) ------------------------------------------------------------------

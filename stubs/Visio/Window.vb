@@ -72,10 +72,10 @@ Namespace Microsoft.Office.Interop.Visio
                 oPage = oNew
                 If colSelected.Count > 0 Then
                     colSelected.Clear()
-                    RaiseEvent SelectionChanged(Me)
+                    HandlerAnswer.Raise(SelectionChangedEvent, Me)
                 End If
                 RefreshForm()
-                RaiseEvent WindowTurnedToPage(Me)
+                HandlerAnswer.Raise(WindowTurnedToPageEvent, Me)
             End Set
         End Property
 
@@ -163,7 +163,7 @@ Namespace Microsoft.Office.Interop.Visio
             colSelected.Clear()
             colSelected.AddRange(colNew)
             If TypeOf Form Is DrawingForm Then CType(Form, DrawingForm).ShowSelection()
-            RaiseEvent SelectionChanged(Me)
+            HandlerAnswer.Raise(SelectionChangedEvent, Me)
         End Sub
 
         '--- Life ----------------------------------------------------------------------------------
@@ -215,13 +215,13 @@ Namespace Microsoft.Office.Interop.Visio
             If colLeft.Count <> colSelected.Count Then
                 colSelected.Clear()
                 colSelected.AddRange(colLeft)
-                RaiseEvent SelectionChanged(Me)
+                HandlerAnswer.Raise(SelectionChangedEvent, Me)
             End If
             If TypeOf Form Is DrawingForm Then CType(Form, DrawingForm).RefreshShapes()
         End Sub
 
         Friend Sub OnActivated()
-            RaiseEvent WindowActivated(Me)
+            HandlerAnswer.Raise(WindowActivatedEvent, Me)
             If Type = VisWinTypes.visDrawing Then oApplication.OnWindowActivated(Me)
         End Sub
 
@@ -257,7 +257,7 @@ Namespace Microsoft.Office.Interop.Visio
             ' A Close from a BeforeWindowClosed handler finds the window already closing.
             Dim frm As System.Windows.Forms.Form = Form
             Form = Nothing
-            RaiseEvent BeforeWindowClosed(Me)
+            HandlerAnswer.Raise(BeforeWindowClosedEvent, Me)
             If oParent Is Nothing Then
                 oApplication.OnWindowClosed(Me)
             Else
@@ -347,6 +347,8 @@ Namespace Microsoft.Office.Interop.Visio
 
         Private Sub Shapes_SelectedIndexChanged(sender As Object, e As EventArgs)
             If blnUpdating Then Return
+            ' A click into a window that isn't the active one activates it first, as the host does.
+            If oWindow.Application.ActiveWindow IsNot oWindow Then oWindow.OnActivated()
             oWindow.SetSelection(lvwShapes.SelectedItems.Cast(Of ListViewItem).Select(Function(i) CType(i.Tag, Shape)).ToList)
         End Sub
 

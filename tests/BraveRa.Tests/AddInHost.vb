@@ -57,14 +57,6 @@ Friend Module AddInHost
         Return oApp
     End Function
 
-    ''' <summary>Starts working with the project's first content language (l2) active, as ticking it in Project
-    ''' properties does, so multilingual fields can be written.</summary>
-    Friend Function StartWithLanguage(strFile As String) As clsApplication
-        Dim oApp As clsApplication = StartWorking(strFile)
-        oApp.oActiveProject.strActiveLang = "l2"
-        Return oApp
-    End Function
-
     ''' <summary>The typed shapes of the active page, in the order of their IDs.</summary>
     Friend Function Shapes(oApp As clsApplication) As List(Of clsShape)
         Return oApp.oActiveProject.oActiveDocument.oActivePage.colShapes.Values.Cast(Of clsShape)().OrderBy(Function(s) s.ID).ToList()

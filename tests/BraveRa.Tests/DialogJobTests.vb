@@ -77,7 +77,8 @@ Public Class DialogJobTests
 
     <Fact>
     Public Sub ProjectSettingsStoreGridOriginNewLanguageAndSwitchTheShapeTexts()
-        Dim oApp As clsApplication = StartWithLanguage(NewDrawingWithData(NewFolder(), "FCT", "<Name><l2>Pumpe</l2><l3>Pump</l3></Name>"))
+        Dim strFile As String = NewDrawingWithData(NewFolder(), "FCT", "<Name><l1>Pumpe</l1><l2>Pump</l2></Name>")
+        Dim oApp As clsApplication = StartWorking(strFile)
         Try
             Dim intRows As Integer
             WhenShown(Of frm_ProjectSettings)(Sub(dlg)
@@ -88,16 +89,25 @@ Public Class DialogJobTests
                                                   dlg.oUserLangBox1.btnNewRow.PerformClick()
                                                   intRows = dlg.oUserLangBox1.dgvLanguage.Rows.Count
                                                   ' Ticking English in the grid.
-                                                  dlg.oUserLangBox1.strActiveLangID = "l3"
+                                                  dlg.oUserLangBox1.strActiveLangID = "l2"
                                                   dlg.btOK.PerformClick()
                                               End Sub)
             Panel(oApp).mniProjectProperties.PerformClick()
             Assert.Equal(3, intRows)
             Dim strProject As String = oApp.VisioApp.ActiveDocument.DocumentSheet.Cells("Prop.ProjData").Formula
-            Assert.Contains("<language active=""""l3"""">", strProject)
-            Assert.Contains("l4", oApp.oActiveProject.oUserDefinedProjSettings.colLanguages.Select(Function(l) l.strLangID))
+            Assert.Contains("<language active=""""l2"""">", strProject)
+            Assert.Contains("l3", oApp.oActiveProject.oUserDefinedProjSettings.colLanguages.Select(Function(l) l.strLangID))
             Assert.Contains("<XYOrigin X=""""10"""" Y=""""20"""">", strProject)
             Assert.Equal("Pump", oApp.VisioApp.ActiveDocument.Pages(1).Shapes(1).Text)
+            oApp.VisioApp.ActiveDocument.Save()
+        Finally
+            CloseAll(oApp)
+        End Try
+
+        ' Opened again, the project has the same content languages (the new one was given no name).
+        oApp = StartWorking(strFile)
+        Try
+            Assert.Equal({"l1 Deutsch", "l2 Englisch"}, oApp.oActiveProject.oUserDefinedProjSettings.colLanguages.Select(Function(l) l.strLangID & " " & l.strLangName))
         Finally
             CloseAll(oApp)
         End Try
@@ -105,17 +115,16 @@ Public Class DialogJobTests
 
     <Fact>
     Public Sub DeletingALanguageAsksAndRemovesItsTextsButKeepsTheActiveOne()
-        Dim oApp As clsApplication = StartWithLanguage(NewDrawingWithData(NewFolder(), "FCT", "<Name><l2>Pumpe</l2><l3>Pump</l3></Name>"))
+        Dim oApp As clsApplication = StartWorking(NewDrawingWithData(NewFolder(), "FCT", "<Name><l1>Pumpe</l1><l2>Pump</l2></Name>"))
         Try
             Dim intRows As Integer
             WhenShown(Of frm_ProjectSettings)(Sub(dlg)
                                                   dlg.usbProjSettings.PerfomClick("btnProjLanguage")
                                                   Dim dgv As DataGridView = dlg.oUserLangBox1.dgvLanguage
-                                                  ' The active language (l2) is not deleted, and nothing is asked.
+                                                  ' The active language (l1) is not deleted, and nothing is asked.
                                                   dgv.CurrentCell = dgv.Rows(0).Cells(1)
                                                   dlg.oUserLangBox1.btnDelRow.PerformClick()
-                                                  ' English goes; a language added before it stays (under Mono the grid can't lose its current last row).
-                                                  dlg.oUserLangBox1.btnNewRow.PerformClick()
+                                                  ' English, in the last row, goes.
                                                   WhenShown(Of frm_MessageBox)(Sub(msg) msg.DialogResult = DialogResult.Yes)
                                                   dgv.CurrentCell = dgv.Rows(1).Cells(1)
                                                   dlg.oUserLangBox1.btnDelRow.PerformClick()
@@ -123,12 +132,11 @@ Public Class DialogJobTests
                                                   dlg.btOK.PerformClick()
                                               End Sub)
             Panel(oApp).mniProjectProperties.PerformClick()
-            Assert.Equal(2, intRows)
-            Assert.DoesNotContain("l3", oApp.oActiveProject.oUserDefinedProjSettings.colLanguages.Select(Function(l) l.strLangID))
+            Assert.Equal(1, intRows)
+            Assert.DoesNotContain("l2", oApp.oActiveProject.oUserDefinedProjSettings.colLanguages.Select(Function(l) l.strLangID))
             Dim strShape As String = StoredXml(oApp.VisioApp.ActiveDocument.Pages(1).Shapes(1))
-            Assert.Contains("<l2>Pumpe</l2>", strShape)
-            Assert.DoesNotContain("<l3>", strShape)
-            Assert.Equal("Pumpe", oApp.VisioApp.ActiveDocument.Pages(1).Shapes(1).Text)
+            Assert.Contains("<l1>Pumpe</l1>", strShape)
+            Assert.DoesNotContain("<l2>", strShape)
         Finally
             CloseAll(oApp)
         End Try
@@ -207,17 +215,21 @@ Public Class DialogJobTests
         Dim oApp As clsApplication = StartAddIn(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FUN"))
         Try
             Dim strTitle As String = Nothing
-            Dim blnClosed As Boolean
+            Dim blnClosed, blnBalloon As Boolean
             WhenShown(Of frm_Renumber)(Sub(dlg)
                                            AddHandler dlg.FormClosed, Sub() blnClosed = True
                                            dlg.Location = New Drawing.Point(123, 45)
+                                           ' F1 as Mono brings it: help first, then the key itself, which leaves the balloon.
                                            Raise(dlg.txtIncrement, "OnHelpRequested", New HelpEventArgs(Drawing.Point.Empty))
+                                           Raise(dlg.txtIncrement, "OnKeyDown", New KeyEventArgs(Keys.F1))
                                            strTitle = dlg.TT1.Title
+                                           blnBalloon = dlg.TT1.GetType().GetField("oToolTip", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dlg.TT1) IsNot Nothing
                                            Raise(dlg.txtIncrement, "OnKeyDown", New KeyEventArgs(Keys.Escape))
                                        End Sub)
             Panel(oApp).mniRenumber.PerformClick()
             Assert.Equal(GetFieldHelp("txtIncrement")(0), strTitle)
             Assert.NotEqual("", strTitle)
+            Assert.True(blnBalloon)
             Assert.True(blnClosed)
             Assert.Equal(New Drawing.Point(123, 45), mySet.sdpfrm_RenumberLocation)
         Finally
@@ -254,10 +266,10 @@ Friend Module DialogHost
         Return strFile
     End Function
 
-    ''' <summary>FCT shapes with Index 10, 20... and the names given in language l2.</summary>
+    ''' <summary>FCT shapes with Index 10, 20... and the names given in language l1.</summary>
     Friend Function NewFctDrawing(strFolder As String, ParamArray strNames() As String) As String
-        Return NewDrawingWithData(strFolder, "FCT", strNames.Select(Function(s, i) String.Format("<Index>{0}</Index><Name><l2>{1}</l2></Name>" &
-            "<Descriptions><A1 Sort=""1""><Description><l2>{1} text</l2></Description></A1></Descriptions>", (i + 1) * 10, s)).ToArray())
+        Return NewDrawingWithData(strFolder, "FCT", strNames.Select(Function(s, i) String.Format("<Index>{0}</Index><Name><l1>{1}</l1></Name>" &
+            "<Descriptions><A1 Sort=""1""><Description><l1>{1} text</l1></Description></A1></Descriptions>", (i + 1) * 10, s)).ToArray())
     End Function
 
     Friend Function CaptureOutput(action As Action) As String

@@ -13,7 +13,7 @@ Public Class FieldEditorJobTests
 
     <Fact>
     Public Sub TextFieldEditIsStoredOnDeselectAndNamesTheShape()
-        Dim oApp As clsApplication = StartWithLanguage(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN"))
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN", "FCT"))
         Try
             Dim oMun As clsShape = Shapes(oApp)(0)
             SelectShape(oMun)
@@ -35,6 +35,17 @@ Public Class FieldEditorJobTests
             Assert.Contains("<ShortName>Pumps</ShortName>", StoredXml(oMun))
             Assert.Contains("Pump group", StoredXml(oMun))
             Assert.Equal("MUN.Pumps", oMun.shaVisShape.Name)
+
+            ' A new project writes its first content language: the FCT is named after its multilingual name.
+            Dim oFct As clsShape = Shapes(oApp)(1)
+            SelectShape(oFct)
+            Dim oFctName As clsShapeFieldTextBox = CType(oFct.colShapeFields.GetShapeField("Name"), clsShapeFieldTextBox)
+            oFctName.FieldControl.TextBox1.Focus()
+            oFctName.FieldControl.Text = "Pumpe"
+            CType(oFct.colShapeFields.GetShapeField("Index"), clsShapeFieldTextBox).FieldControl.TextBox1.Focus()
+            oFct.oDoc.oVisioWin.DeselectAll()
+            Assert.Contains("<Name><l1>Pumpe</l1></Name>", StoredXml(oFct))
+            Assert.Equal("Pumpe", oFct.shaVisShape.Name)
         Finally
             CloseAll(oApp)
         End Try
@@ -42,7 +53,7 @@ Public Class FieldEditorJobTests
 
     <Fact>
     Public Sub UpdateButtonWritesTheFunctionsOfThePageIntoTheAutoTextField()
-        Dim oApp As clsApplication = StartWithLanguage(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN", "FUN", "FUN"))
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN", "FUN", "FUN"))
         Try
             Dim lst As List(Of clsShape) = Shapes(oApp)
             lst(1).colShapeFields.GetShapeField("Index").Value = "20"
@@ -76,6 +87,8 @@ Public Class FieldEditorJobTests
             Assert.DoesNotContain("Status>", StoredXml(oFct))
 
             SelectShape(oFct)
+            ' The list holds the rows of the program language only.
+            Assert.Equal({"offen", "in Arbeit", "fertig"}, oStatus.FieldControl.ComboBox.Items.Cast(Of Object)().Select(Function(o) oStatus.FieldControl.ComboBox.GetItemText(o)))
             oStatus.FieldControl.ComboBox.SelectedIndex = oStatus.FieldControl.ComboBox.FindStringExact("in Arbeit")
             oWin.DeselectAll()
             Assert.Contains("<Status>in Arbeit</Status>", StoredXml(oFct))
@@ -90,7 +103,7 @@ Public Class FieldEditorJobTests
     <Fact>
     Public Sub EnterInTheGridAddsARowWhoseTextIsStored()
         Dim strFile As String = NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT")
-        Dim oApp As clsApplication = StartWithLanguage(strFile)
+        Dim oApp As clsApplication = StartWorking(strFile)
         Try
             Dim oFct As clsShape = Shapes(oApp)(0)
             SelectShape(oFct)
@@ -99,20 +112,24 @@ Public Class FieldEditorJobTests
             Raise(oGrid, "OnKeyDown", New KeyEventArgs(Keys.Enter))
             Assert.Equal(1, oGrid.RowCount)
             oGrid.Rows(0).Cells("Description").Value = "Pumps water"
+            ' Enter on the last row adds the next row, sorted after it.
+            Raise(oGrid, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Assert.Equal(2, oGrid.RowCount)
             oFct.oDoc.oVisioWin.DeselectAll()
             Assert.Contains("Pumps water", StoredXml(oFct))
+            Assert.Contains("Sort=""""2""""", StoredXml(oFct))
             oFct.oDoc.oVisioDoc.Save()
         Finally
             CloseAll(oApp)
         End Try
 
         ' Opened again, the grid shows the stored row.
-        oApp = StartWithLanguage(strFile)
+        oApp = StartWorking(strFile)
         Try
             Dim oFct As clsShape = Shapes(oApp)(0)
             SelectShape(oFct)
             Dim oGrid As DataGridView = CType(oFct.colShapeFields.GetShapeField("Descriptions"), clsShapeFieldEditableGrid).FieldControl.DataGrid1
-            Assert.Equal(1, oGrid.RowCount)
+            Assert.Equal(2, oGrid.RowCount)
             Assert.Equal("Pumps water", oGrid.Rows(0).Cells("Description").Value)
         Finally
             CloseAll(oApp)
@@ -121,12 +138,12 @@ Public Class FieldEditorJobTests
 
     <Fact>
     Public Sub TickedRowOfTheRelatedListIsStoredWithTheShape()
-        ' The PST shape lies on the FCT shape and refers to it, whose descriptions it picks from (language l2 is the project's first).
+        ' The PST shape lies on the FCT shape and refers to it, whose descriptions it picks from (language l1 is the project's first).
         Dim strFile As String = NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT", "PST")
         Dim oHost As New Visio.Application
         Dim oVisDoc As Visio.Document = oHost.Documents.Open(strFile)
         Dim oPage As Visio.Page = oVisDoc.Pages(1)
-        For Each kv In {({1, "<Shape><Descriptions><A1 Sort=""1""><Description><l2>Pumps water</l2></Description></A1><A2 Sort=""2""><Description><l2>Stops</l2></Description></A2></Descriptions></Shape>"}),
+        For Each kv In {({1, "<Shape><Descriptions><A1 Sort=""1""><Description><l1>Pumps water</l1></Description></A1><A2 Sort=""2""><Description><l1>Stops</l1></Description></A2></Descriptions></Shape>"}),
                         ({2, String.Format("<Shape><Descriptions Relation=""{0}|{1}"" /></Shape>", oPage.ID, oPage.Shapes(1).ID)})}
             Dim oShape As Visio.Shape = oPage.Shapes(CInt(kv(0)))
             oShape.AddNamedRow(Visio.VisSectionIndices.visSectionProp, "data1", 0)
@@ -136,7 +153,7 @@ Public Class FieldEditorJobTests
         oVisDoc.Save()
         oVisDoc.Close()
 
-        Dim oApp As clsApplication = StartWithLanguage(strFile)
+        Dim oApp As clsApplication = StartWorking(strFile)
         Try
             Dim oPst As clsShape = Shapes(oApp)(1)
             SelectShape(oPst)
@@ -182,7 +199,7 @@ Public Class FieldEditorJobTests
 
     <Fact>
     Public Sub FocusedFieldShowsInTheTranslationWindow()
-        Dim oApp As clsApplication = StartWithLanguage(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN"))
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN"))
         Try
             Dim oMun As clsShape = Shapes(oApp)(0)
             oMun.colShapeFields.GetShapeField("Name").Value = "Pump group"

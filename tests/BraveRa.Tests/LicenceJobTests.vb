@@ -44,9 +44,9 @@ Public Class LicenceJobTests
         Next
         Dim oB As Visio.Shape = oPage.Shapes(1)
         SetUserCell(oB, "OBRODORShapeTyp", "FCT")
-        oB.AddNamedRow(Visio.VisSectionIndices.visSectionProp, "Bogus", 0)
+        oB.AddNamedRow(Visio.VisSectionIndices.visSectionProp, "Nr", 0)
         oB.AddNamedRow(Visio.VisSectionIndices.visSectionProp, "data1", 0)
-        oB.Cells("Prop.data1").Formula = String.Format("""<Shape Relation=""""{0}|{1}""""><Name><l2>Pumpe</l2></Name></Shape>""", oDoc.Pages(1).ID, oDoc.Pages(1).Shapes(1).ID)
+        oB.Cells("Prop.data1").Formula = String.Format("""<Shape Relation=""""{0}|{1}""""><Name><l1>Pumpe</l1></Name></Shape>""", oDoc.Pages(1).ID, oDoc.Pages(1).Shapes(1).ID)
         Dim strFile As String = Path.Combine(strFolder, "Master.vsdx")
         oDoc.SaveAs(strFile)
         oDoc.Close()
@@ -161,7 +161,7 @@ Public Class LicenceJobTests
     ''' deleting the licence values starts the trial anew, and the settings file can be deleted.</summary>
     <Fact>
     Public Sub DebugWindowLogsShowsTheStateAndResetsTheLicence()
-        Dim oApp As clsApplication = StartWithLanguage(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT"))
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT"))
         Try
             Dim frm As New frm_Debugging(oApp)
             oApp.frmDebug = frm
@@ -177,7 +177,7 @@ Public Class LicenceJobTests
 
             Dim strMessage As Func(Of String) = CloseNextMessage()
             frm.btnDebugMessage.PerformClick()
-            Assert.Equal("l2", strMessage())
+            Assert.Equal("l1", strMessage())
 
             LicenceKey().SetValue("Enable", "1")
             frm.btnDelReg.PerformClick()
@@ -197,7 +197,6 @@ Public Class LicenceJobTests
     <Fact>
     Public Sub AddOnToolsCleanArrangeAlignMarkAndImport()
         Dim oApp As clsApplication = StartWorking(AddonDrawing(NewFolder()))
-        oApp.oActiveProject.strActiveLang = "l2"
         Try
             Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
             Dim oWin As Visio.Window = oDoc.oVisioWin
@@ -213,7 +212,7 @@ Public Class LicenceJobTests
 
             Press(frm.btnAll)
             Assert.Equal("LORMEFENRepBorder", oMasterPage.Shapes(1).Name)
-            Assert.Equal({0S, 0S, -1S}, {oB.CellExists("Prop.Bogus", 0), oB.CellExists("User.OBRODORShapeTyp", 0), oB.CellExists("Prop.data1", 0)})
+            Assert.Equal({0S, 0S, -1S}, {oB.CellExists("Prop.Nr", 0), oB.CellExists("User.OBRODORShapeTyp", 0), oB.CellExists("Prop.data1", 0)})
             Assert.Equal("TRUE", oC.Cells("LockThemeEffects").Formula.ToUpper())
 
             Press(frm.btnActualize)

@@ -231,13 +231,37 @@ Public Class LifecycleJobTests
         End Try
     End Sub
 
+    ''' <summary>B1: a data flow of version 2.0 is brought to 2.1 when selected; its arrow actions keep their toggles.</summary>
+    <Fact>
+    Public Sub OldDataFlowIsUpgradedWhenSelected()
+        Dim strFile As String = NewDrawing(NewFolder(), "Master.vsdx", "REP", "DFL")
+        Dim oDoc As Visio.Document = New Visio.Application().Documents.Open(strFile)
+        Dim oShape As Visio.Shape = oDoc.Pages(1).Shapes(1)
+        SetUserCell(oShape, "Version", "2.0")
+        For Each strRow As String In {"1", "2", "begin", "end", "both"}
+            oShape.AddNamedRow(Visio.VisSectionIndices.visSectionAction, strRow, 0)
+        Next
+        oDoc.Save()
+        oDoc.Close()
+        Dim oApp As clsApplication = StartWorking(strFile)
+        Try
+            Dim oDfl As clsShape = Shapes(oApp)(0)
+            oDfl.oDoc.oVisioWin.Select(oDfl.shaVisShape, Visio.VisSelectArgs.visSelect)
+            oShape = oDfl.shaVisShape
+            Assert.StartsWith("IF(BeginArrow>0;IF(EndArrow>0;SETF(", oShape.Cells("Actions.1.Action").Formula)
+            Assert.Equal("IF(BeginArrow>0;IF(EndArrow>0;""left"";""right"");""left"")", oShape.Cells("Actions.1.Menu").Formula)
+            Assert.Equal({0S, "2.1"}, {oShape.CellExists("Actions.begin", 0), oDfl.strVersion})
+        Finally
+            CloseAll(oApp)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TextTypedIntoATypedShapeGivesWayToItsTextField()
         Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN"))
         Try
             Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
             Dim oMun As clsShape = ShapeOfType(oDoc, "MUN")
-            oApp.oActiveProject.strActiveLang = oApp.oActiveProject.oUserDefinedProjSettings.colLanguages(0).strLangID
             oMun.colShapeFields.GetShapeField("Name").Value = "Pump group"
             oDoc.oVisioWin.Select(oMun.shaVisShape, Visio.VisSelectArgs.visSelect)
 

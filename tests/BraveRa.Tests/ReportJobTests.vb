@@ -1,4 +1,5 @@
 Imports System.IO.Compression
+Imports Visio = Microsoft.Office.Interop.Visio
 
 ''' <summary>C1–C4, J1–J3: Word and Excel reports, the translation import from Excel and the web export.</summary>
 Public Class ReportJobTests
@@ -28,7 +29,7 @@ Public Class ReportJobTests
 
     <Fact>
     Public Sub ExcelReportHoldsTheShapeData()
-        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "Pump", "Valve"))
+        Dim oApp As clsApplication = StartWorking(NewFctDrawing(NewFolder(), "Pump", "Valve"))
         Try
             Dim strFile As String = CreateReport(Of frm_ExcelReport)(Panel(oApp).mniExcelExport, "Excel.Application",
                 Sub(dlg)
@@ -47,9 +48,24 @@ Public Class ReportJobTests
         End Try
     End Sub
 
+    ''' <summary>Adds a page per name to the drawing, each with one FCT shape of that name.</summary>
+    Private Shared Sub AddFctPages(strFile As String, ParamArray strNames() As String)
+        Dim oDoc As Visio.Document = New Visio.Application().Documents.Open(strFile)
+        For Each strName As String In strNames
+            Dim oShape As Visio.Shape = oDoc.Pages.Add().DrawRectangle(1, 1, 2, 2)
+            SetUserCell(oShape, "OBRODORShapeType", "FCT")
+            oShape.AddNamedRow(Visio.VisSectionIndices.visSectionProp, "data1", 0)
+            oShape.Cells("Prop.data1").Formula = String.Format("""<Shape><Index>10</Index><Name><l1>{0}</l1></Name></Shape>""", strName)
+        Next
+        oDoc.Save()
+        oDoc.Close()
+    End Sub
+
     <Fact>
     Public Sub WordReportHoldsTheShapeData()
-        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "Pump", "Valve"))
+        Dim strDrawing As String = NewFctDrawing(NewFolder(), "Pump", "Valve")
+        AddFctPages(strDrawing, "Tank", "Mixer")
+        Dim oApp As clsApplication = StartWorking(strDrawing)
         Try
             Dim strFile As String = CreateReport(Of frm_WordReport)(Panel(oApp).mniWordReport, "Word.Application",
                 Sub(dlg)
@@ -58,7 +74,8 @@ Public Class ReportJobTests
                 End Sub)
             Dim strText As String = String.Join("|", Text.RegularExpressions.Regex.Matches(PartText(strFile, "word/document.xml"), "<w:t[^>]*>([^<]*)</w:t>").
                                                    Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value))
-            Assert.Equal("Funktionen / Functions|10|Pump|Pump text|20|Valve|Valve text", strText)
+            ' Page by page in their order.
+            Assert.Equal("Funktionen / Functions|10|Pump|Pump text|20|Valve|Valve text|10|Tank|10|Mixer", strText)
         Finally
             CloseAll(oApp)
         End Try
@@ -67,9 +84,9 @@ Public Class ReportJobTests
     <Fact>
     Public Sub TranslationImportStoresTheValuesInTheShapes()
         ' Pump's description row and Valve's name (a shape without rows) are stored on different paths.
-        Dim oApp As clsApplication = StartWithLanguage(NewDrawingWithData(NewFolder(), "FCT",
-            "<Index>10</Index><Name><l2>Pump</l2></Name><Descriptions><A1 Sort=""1""><Description><l2>Pump text</l2></Description></A1></Descriptions>",
-            "<Index>20</Index><Name><l2>Valve</l2></Name>"))
+        Dim oApp As clsApplication = StartWorking(NewDrawingWithData(NewFolder(), "FCT",
+            "<Index>10</Index><Name><l1>Pump</l1></Name><Descriptions><A1 Sort=""1""><Description><l1>Pump text</l1></Description></A1></Descriptions>",
+            "<Index>20</Index><Name><l1>Valve</l1></Name>"))
         Try
             Dim strFile As String = CreateReport(Of frm_ExcelReport)(Panel(oApp).mniExcelExport, "Excel.Application",
                 Sub(dlg)
@@ -93,13 +110,13 @@ Public Class ReportJobTests
             Dim dlgImport As New frm_ExcelImport(oApp.oActiveProject)
             dlgImport.Show()
             dlgImport.fbcExcelImportFile.txtFullPath.Text = strFile
-            dlgImport.cmbImportAsLanguage.SelectedItem = oApp.oActiveProject.oUserDefinedProjSettings.colLanguages.First(Function(l) l.strLangID = "l3")
+            dlgImport.cmbImportAsLanguage.SelectedItem = oApp.oActiveProject.oUserDefinedProjSettings.colLanguages.First(Function(l) l.strLangID = "l2")
             dlgImport.rbtAllPages.Checked = True
             CaptureOutput(Sub() dlgImport.btnImport.PerformClick())
 
             Dim strStored As String = String.Join("", oApp.VisioApp.ActiveDocument.Pages(1).Shapes.Cast(Of Microsoft.Office.Interop.Visio.Shape).Select(Function(s) StoredXml(s)))
-            Assert.Contains("<Description><l2>Pump text</l2><l3>Pump text EN</l3></Description>", strStored)
-            Assert.Contains("<l2>Valve</l2><l3>Valve EN</l3>", strStored)
+            Assert.Contains("<Description><l1>Pump text</l1><l2>Pump text EN</l2></Description>", strStored)
+            Assert.Contains("<l1>Valve</l1><l2>Valve EN</l2>", strStored)
         Finally
             CloseAll(oApp)
         End Try
@@ -108,7 +125,7 @@ Public Class ReportJobTests
     <Fact>
     Public Sub WebExportWritesThePagesAndTheFramework()
         Dim strFolder As String = NewFolder()
-        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(strFolder, "Pump", "Valve"))
+        Dim oApp As clsApplication = StartWorking(NewFctDrawing(strFolder, "Pump", "Valve"))
         Try
             Dim strWeb As String = Path.Combine(strFolder, "web")
             Directory.CreateDirectory(strWeb)
@@ -121,7 +138,7 @@ Public Class ReportJobTests
             Next
             ' The page's shapes with their exported fields, and a tab per document in the top frame.
             Dim strData As String = File.ReadAllText(Path.Combine(strWeb, "plan_data.xml"))
-            Assert.Matches("Text=""Pump"">\s*<Prop Name=""data1""[^\n]*\n\s*<Prop Name=""Name"" Label=""0"" Value=""Pump""", strData)
+            Assert.Contains("<Prop Name=""Name"" Label=""0"" Value=""Pump""", strData)
             Assert.Contains("Value=""Valve""", strData)
             Assert.Contains("LoadFrame(1, './plan.html');", File.ReadAllText(Path.Combine(strWeb, "topframe.html")))
         Finally

@@ -6,10 +6,10 @@ Public Class WindowJobTests
 
     <Fact>
     Public Sub TranslationWindowShowsTheFieldInTheLanguageChosenInItsCombo()
-        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "Pumpe"))
+        Dim oApp As clsApplication = StartWorking(NewFctDrawing(NewFolder(), "Pumpe"))
         Try
             Dim oName As clsShapeField = Shapes(oApp)(0).colShapeFields.GetShapeField("Name")
-            oName.ValueOfLang("l3") = "Pump"
+            oName.ValueOfLang("l2") = "Pump"
             Dim frmPanel As frm_LORMEFENMain = Panel(oApp)
             frmPanel.tsbTranslation.PerformClick()
             Pump()
@@ -30,7 +30,7 @@ Public Class WindowJobTests
 
     <Fact>
     Public Sub ShapeBuilderTypesTheSelectedPlainShapeAndLeavesTypedOnes()
-        Dim oApp As clsApplication = StartWithLanguage(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT", ""))
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "FCT", ""))
         Try
             Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
             Dim frmPanel As frm_LORMEFENMain = Panel(oApp)
@@ -113,7 +113,7 @@ Public Class WindowJobTests
 
     <Fact>
     Public Sub PreviousAndNextSelectTheShapesSelectedBefore()
-        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "A", "B"))
+        Dim oApp As clsApplication = StartWorking(NewFctDrawing(NewFolder(), "A", "B"))
         Try
             Dim lst As List(Of clsShape) = Shapes(oApp)
             Dim oWin As Visio.Window = lst(0).oDoc.oVisioWin
@@ -139,14 +139,14 @@ Public Class WindowJobTests
     ''' fields into the active language and stores every shape; "store all" stores the active page.</summary>
     <Fact>
     Public Sub ReviseShapeXmlAndStoreAllWriteTheShapesData()
-        Dim oApp As clsApplication = StartWithLanguage(NewDrawingWithData(NewFolder(), "FCT", "<Name>Pumpe</Name><Bogus>x</Bogus>", "<Index>20</Index>"))
+        Dim oApp As clsApplication = StartWorking(NewDrawingWithData(NewFolder(), "FCT", "<Name>Pumpe</Name><Bogus>x</Bogus>", "<Index>20</Index>"))
         Try
             Dim frmPanel As frm_LORMEFENMain = Panel(oApp)
             frmPanel.mniOBRODOR.Visible = True
             Dim lst As List(Of clsShape) = Shapes(oApp)
             frmPanel.mniAdjustShapes.PerformClick()
             Assert.DoesNotContain("Bogus", StoredXml(lst(0).shaVisShape))
-            Assert.Contains("<Name><l2>Pumpe</l2></Name>", StoredXml(lst(0).shaVisShape))
+            Assert.Contains("<Name><l1>Pumpe</l1></Name>", StoredXml(lst(0).shaVisShape))
 
             lst(1).colShapeFields.GetShapeField("Index").Value = "30"
             frmPanel.SaveAllShapesToolStripMenuItem.PerformClick()
@@ -158,7 +158,7 @@ Public Class WindowJobTests
 
     <Fact>
     Public Sub XmlExportWritesTheProjectWithItsPagesAndShapes()
-        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "Pumpe"))
+        Dim oApp As clsApplication = StartWorking(NewFctDrawing(NewFolder(), "Pumpe"))
         Try
             Dim frmPanel As frm_LORMEFENMain = Panel(oApp)
             frmPanel.mniOBRODOR.Visible = True
@@ -171,7 +171,7 @@ Public Class WindowJobTests
             xml.Load(strFile)
             Dim oShape As clsShape = Shapes(oApp)(0)
             Dim xnoShape As Xml.XmlNode = xml.SelectSingleNode(String.Format("/project/page[@ID='{0}']/shape[@ID='{1}'][@type='FCT']", oShape.oPage.intPageId, oShape.ID))
-            Assert.Equal("Pumpe", xnoShape.SelectSingleNode("Name/l2").InnerText)
+            Assert.Equal("Pumpe", xnoShape.SelectSingleNode("Name/l1").InnerText)
             Assert.NotNull(xml.SelectSingleNode("/project/properties/language"))
 
             ' A second export replaces the file.
@@ -189,13 +189,11 @@ Public Class WindowJobTests
     Public Sub RepCopyKeepsOnlyTheMasterPages()
         Dim strFolder As String = NewFolder()
         Dim oApp As clsApplication = StartAddIn(NewDrawing(strFolder, "Master.vsdx", "REP", "FCT"))
-        Dim strOldDir As String = Environment.CurrentDirectory
         Try
             Dim oDoc As clsDocument = oApp.oActiveProject.oActiveDocument
             oDoc.oVisioDoc.Pages.Add()
             Pump()
             CType(oDoc.colPages.Values.Cast(Of clsPage)().First(Function(p) p.intPageId = oDoc.oVisioDoc.Pages(1).ID), clsPage).IsMaster = True
-            Environment.CurrentDirectory = strFolder
             Dim frmPanel As frm_LORMEFENMain = Panel(oApp)
             frmPanel.mniOBRODOR.Visible = True
             frmPanel.DelStdPagesToolStripMenuItem.PerformClick()
@@ -207,7 +205,6 @@ Public Class WindowJobTests
             Assert.Equal(1, oCopy.Pages.Count)
             Assert.Equal(2, oMaster.Pages.Count)
         Finally
-            Environment.CurrentDirectory = strOldDir
             CloseAll(oApp)
         End Try
     End Sub
@@ -215,7 +212,7 @@ Public Class WindowJobTests
     ''' <summary>G5 runs for its two fixed user names only (Environment.UserName, from the process' USER).</summary>
     <Fact>
     Public Sub LinkingFctShapesToTheMasterIsLeftToItsUsers()
-        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "Pumpe"))
+        Dim oApp As clsApplication = StartWorking(NewFctDrawing(NewFolder(), "Pumpe"))
         Try
             If Environment.UserName = "devuser" Or Environment.UserName = "devuser2" Then Exit Sub
             Dim oShape As clsShape = Shapes(oApp)(0)
@@ -230,14 +227,16 @@ Public Class WindowJobTests
         End Try
     End Sub
 
-    ''' <summary>G1 and G3 open their dialogs.</summary>
+    ''' <summary>G1 and G3 open their dialogs; the master copy finds the master page chosen.</summary>
     <Fact>
     Public Sub TurnBackAndMasterCopyEntriesOpenTheirDialogs()
-        Dim oApp As clsApplication = StartWithLanguage(NewFctDrawing(NewFolder(), "Pumpe"))
+        Dim oApp As clsApplication = StartWorking(NewFctDrawing(NewFolder(), "Pumpe"))
         Try
             Dim frmPanel As frm_LORMEFENMain = Panel(oApp)
             frmPanel.mniOBRODOR.Visible = True
+            Shapes(oApp)(0).oPage.IsMaster = True
             Dim lstShown As New List(Of String)
+            Dim strSourcePage As String = Nothing
             WhenShown(Of frm_TurnBack)(Sub(frm)
                                            lstShown.Add(frm.Name)
                                            frm.Close()
@@ -245,10 +244,14 @@ Public Class WindowJobTests
             frmPanel.mniTurnBack.PerformClick()
             WhenShown(Of frm_MasterCopy)(Sub(frm)
                                              lstShown.Add(frm.Name)
+                                             frm.cmbSourcePage.SelectedIndex = -1
+                                             frm.cmbSourcePage.SelectedIndex = 0
+                                             strSourcePage = frm.lblSourcePage.Text
                                              frm.Close()
                                          End Sub)
             frmPanel.MasterPageCopyToolStripMenuItem.PerformClick()
             Assert.Equal({"frm_TurnBack", "frm_MasterCopy"}, lstShown)
+            Assert.Equal(oApp.VisioApp.ActiveDocument.Pages(1).Name, strSourcePage)
         Finally
             CloseAll(oApp)
         End Try
