@@ -277,6 +277,7 @@ Namespace Microsoft.Office.Interop.Visio
         Private ReadOnly cmbPages As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 160}
         Private ReadOnly lvwShapes As New ListView With {.View = View.Details, .FullRowSelect = True, .HideSelection = False, .Dock = DockStyle.Fill}
         Private blnUpdating As Boolean
+        Private blnClickPending As Boolean
 
         Friend Sub New(Window As Window)
             oWindow = Window
@@ -346,10 +347,19 @@ Namespace Microsoft.Office.Interop.Visio
         End Sub
 
         Private Sub Shapes_SelectedIndexChanged(sender As Object, e As EventArgs)
-            If blnUpdating Then Return
+            If blnUpdating OrElse blnClickPending Then Return
+            ' As on the host, a click is one change: it ends first, then the window takes the focus, then the selection moves.
+            blnClickPending = True
+            BeginInvoke(New MethodInvoker(AddressOf Shapes_ClickDone))
+        End Sub
+
+        Private Sub Shapes_ClickDone()
+            blnClickPending = False
+            Dim colClicked As List(Of Shape) = lvwShapes.SelectedItems.Cast(Of ListViewItem).Select(Function(i) CType(i.Tag, Shape)).ToList
             ' A click into a window that isn't the active one activates it first, as the host does.
             If oWindow.Application.ActiveWindow IsNot oWindow Then oWindow.OnActivated()
-            oWindow.SetSelection(lvwShapes.SelectedItems.Cast(Of ListViewItem).Select(Function(i) CType(i.Tag, Shape)).ToList)
+            lvwShapes.Focus()
+            oWindow.SetSelection(colClicked)
         End Sub
 
         ''' <summary>A double click runs the shape's EventDblClick; the stand-in knows QUEUEMARKEREVENT.</summary>
