@@ -12,6 +12,7 @@ Public Class clsCalreRo
 
     Private WithEvents _WebClient As WebClient
     Private _blnAllFilesProceeded As Boolean = False
+    Private _iPendingDownloads As Integer = 0
     Friend _BuildURLs As New Collection
     Private frmUpdateDialog As New frmUpdateDialog
 
@@ -169,6 +170,7 @@ Public Class clsCalreRo
 
         Catch ex As Exception
             MessageBox.Show("Error Parsing " & Environment.NewLine & ex.Message.ToString)
+            Throw
         End Try
     End Sub
 
@@ -187,7 +189,7 @@ Public Class clsCalreRo
                 ParentForm.Close()
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -196,11 +198,17 @@ Public Class clsCalreRo
         request.Method = "GET"
         request.Credentials = New System.Net.NetworkCredential("<username>", "<password>")
         Dim response As System.Net.WebResponse = request.GetResponse()
-        Dim reader As New System.IO.StreamReader(response.GetResponseStream())
-        Dim urltext As String = reader.ReadToEnd()
-        reader.Close()
-        response.Close()
-        Return urltext
+        Try
+            Dim reader As New System.IO.StreamReader(response.GetResponseStream())
+            Try
+                Dim urltext As String = reader.ReadToEnd()
+                Return urltext
+            Finally
+                reader.Close()
+            End Try
+        Finally
+            response.Close()
+        End Try
     End Function
 
     Public Sub CancelDownload()
@@ -209,19 +217,27 @@ Public Class clsCalreRo
 
     Public Function DownloadBuildAsync(ziel As String, strUri As String) As Boolean
         Try
+            If _WebClient IsNot Nothing Then
+                AddHandler _WebClient.DownloadFileCompleted, AddressOf _WebClient_DownloadFileCompleted
+                AddHandler _WebClient.DownloadProgressChanged, AddressOf _WebClient_DownloadProgressChanged
+            End If
             _WebClient = New WebClient
             _WebClient.Credentials = New System.Net.NetworkCredential("<username>", "<password>")
             Dim oUri As New System.Uri(strUri)
             _WebClient.DownloadFileAsync(oUri, ziel)
+            _iPendingDownloads += 1
         Catch ex As System.UriFormatException
             MessageBox.Show(ex.Message)
         End Try
     End Function
 
     Private Sub _WebClient_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles _WebClient.DownloadFileCompleted
+        _iPendingDownloads -= 1
         If e.Error Is Nothing Then
-            If _blnAllFilesProceeded Then RaiseEvent LORMEFENDownloadComplete(Me, True)
+            If _blnAllFilesProceeded AndAlso _iPendingDownloads <= 0 Then RaiseEvent LORMEFENDownloadComplete(Me, True)
         Else
+            ' A failed file ends the run: the files still downloading report no success after it.
+            _blnAllFilesProceeded = False
             RaiseEvent LORMEFENDownloadComplete(Me, False)
         End If
     End Sub
