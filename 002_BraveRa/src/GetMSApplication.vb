@@ -27,6 +27,8 @@ Module GetMSApplication
                 MsAppvar = "PowerPoint.Application"
         End Select
         Dim MsAppKey As RegistryKey = Registry.ClassesRoot
-        Return (MsAppKey.OpenSubKey(MsAppvar) IsNot Nothing)
+        Using MsAppSubKey As RegistryKey = MsAppKey.OpenSubKey(MsAppvar)
+            Return (MsAppSubKey IsNot Nothing)
+        End Using
     End Function
 End Module
