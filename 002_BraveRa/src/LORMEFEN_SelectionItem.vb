@@ -443,9 +443,9 @@ Friend Class clsReportItem
             Dim oParentSelDefItem As clsSelectionItem = Nothing
             With oReportItemType.oReportItemTypes.oReport
                 ' SelectionItems are added at the beginning to define the item-children-relations
-                If .oSelectionDefinition.GetByType(oReportItemType.strType).UpperItem IsNot Nothing Then
-                    oParentSelDefItem = .oSelectionDefinition.GetByType(oReportItemType.strType)
-                    If oParentSelDefItem IsNot Nothing Then
+                oParentSelDefItem = .oSelectionDefinition.GetByType(oReportItemType.strType)
+                If oParentSelDefItem IsNot Nothing Then
+                    If oParentSelDefItem.UpperItem IsNot Nothing Then
                         Dim i As Integer
                         ' UpperItems lists the nearest parent first and the root last, so walking
                         ' it backwards adds ancestors from the top down. That order lets
