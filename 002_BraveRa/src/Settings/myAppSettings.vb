@@ -308,16 +308,21 @@ Public Class XmlSerialization
             Dim xr As New XmlTextReader(objStreamReader)
             ' With no resolver, external DTDs and entities referenced by the file are not fetched.
             xr.XmlResolver = Nothing
-            If x.CanDeserialize(xr) Then
-                mySet = x.Deserialize(xr)
+            Try
+                If x.CanDeserialize(xr) Then
+                    mySet = x.Deserialize(xr)
+                    xr.Close()
+                    objStreamReader.Close()
+                    Return mySet
+                Else
+                    xr.Close()
+                    objStreamReader.Close()
+                    Return Nothing
+                End If
+            Finally
                 xr.Close()
                 objStreamReader.Close()
-                Return mySet
-            Else
-                xr.Close()
-                objStreamReader.Close()
-                Return Nothing
-            End If
+            End Try
         End If
         Return Nothing
     End Function
