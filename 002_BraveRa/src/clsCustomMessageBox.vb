@@ -72,6 +72,7 @@ Friend Class clsCustomMessageBox
         Dim oMsgResult As New msgDialogResult
         oMsgResult.blnDontShowAgain = frmCustomMsg.blnDontShowAgain
         oMsgResult.oResult = d
+        frmCustomMsg.Dispose()
 
         Return oMsgResult
 
