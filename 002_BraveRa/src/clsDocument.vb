@@ -281,13 +281,15 @@ Friend Class clsDocument
                 Dim oShape As clsShape = oActivePage.colShapes.GetShape(Window.Selection(1))
                 If Not oShape Is Nothing Then
                     ' get the new active shape and activate it
-                    oShape.Activate()
+                    If Not oShape Is oLastActiveShape Then
+                        oShape.Activate()
+                    End If
                     oActiveShape = oShape
                 End If
 
                 ' The previous shape is deactivated only after the new one has been activated and
                 ' stored as oActiveShape.
-                If Not oLastActiveShape Is Nothing Then
+                If Not oLastActiveShape Is Nothing AndAlso Not oLastActiveShape Is oActiveShape Then
                     oLastActiveShape.Deactivate()
                 End If
             Else
@@ -358,6 +360,11 @@ Friend Class clsDocument
     Private Sub oVisioDoc_BeforeDocumentSaveAs(ByVal doc As Visio.Document) Handles oVisioDoc.BeforeDocumentSaveAs
         'Before the document gets saved the Visio Shapes are deselected to avoid InteropError during the save process
         DeselectAll()
+    End Sub
+
+    Private Sub oVisioDoc_BeforeDocumentClose(ByVal doc As Visio.Document) Handles oVisioDoc.BeforeDocumentClose
+        timCheckWindowStatus.Stop()
+        timCheckWindowStatus.Dispose()
     End Sub
     Friend Sub ChangeMasterRefName(ByVal strMasterDocName As String)
         If Not oVisioDoc.DocumentSheet.CellExists("User.ProjDoc", 0) = Visio.VisExistsFlags.visExistsAnywhere Then
@@ -460,6 +467,11 @@ Friend Class clsDocument
 
     End Sub
     Friend Sub AddBlankPage()
+        For Each oExistingPage As Visio.Page In oVisioDoc.Pages
+            If oExistingPage.Name = "B-l-a-n-k" Then
+                Exit Sub
+            End If
+        Next
         Try
             ' DeleteBlankPage finds this page by the same literal name, so both must match.
             oVisioDoc.Pages.Add.Name = "B-l-a-n-k"
