@@ -23,9 +23,10 @@ Class clsDocuments
 
     If Not Me.ContainsKey(doc.ID) Then
 
-      ' The progress bar is only activated when it is not active yet. Deactivate below runs
-      ' unconditionally, so a bar started by the caller is closed here too.
-      If Not oProject.oLORMEFENApp.oProgress.IsActive Then oProject.oLORMEFENApp.oProgress.Activate(clsProgress.enmProgessType.SingleBar)
+      ' The progress bar is only activated when it is not active yet, and it is only
+      ' deactivated below when it was activated here, so a bar started by the caller stays open.
+      Dim blnOwnProgress As Boolean = Not oProject.oLORMEFENApp.oProgress.IsActive
+      If blnOwnProgress Then oProject.oLORMEFENApp.oProgress.Activate(clsProgress.enmProgessType.SingleBar)
       Dim oDoc As New clsDocument(oProject, doc)
 
       Me.Add(doc.ID, oDoc)
@@ -34,7 +35,7 @@ Class clsDocuments
       oDoc.CreatePageCollection()
       oDoc.CreateMasterShapeReference()
 
-      oProject.oLORMEFENApp.oProgress.Deactivate()
+      If blnOwnProgress Then oProject.oLORMEFENApp.oProgress.Deactivate()
 
       oDoc.CreateAddonWindow()
       oDoc.MaximizeWindow()
