@@ -26,6 +26,7 @@ Friend Class clsExcelReport
                 oReportItems = New clsReportTypeItems(Me)
                 oReportItems.CreateItems()
             End If
+            If blnStopRecording Then Exit Sub
             ' Starte EXCEL
             If IO.File.Exists(strExcelDot) Then
                 oOutputApplication = New clsOutputApplication.clsExcelWB(Me, strExcelDot)
@@ -39,11 +40,14 @@ Friend Class clsExcelReport
             If Not blnStopRecording Then
                 Call (New clsOutputItems(Me)).StartPrinting()
             End If
-            ' Set frm state to false when finished working...
-            oProcProject.oLORMEFENApp.oProgress.Deactivate()
             ' Excel is shown only after a run with no exception.
             oOutputApplication.Visible = True
+        Catch ex As Exception
+            If oOutputApplication IsNot Nothing Then oOutputApplication.Quit()
+            Throw
         Finally
+            ' Set frm state to false when finished working...
+            oProcProject.oLORMEFENApp.oProgress.Deactivate()
             ' Return to original culture
             thr.CurrentCulture = cul
         End Try
