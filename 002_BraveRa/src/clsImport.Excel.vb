@@ -32,13 +32,15 @@ Friend Class clsExcelImport : Inherits clsReport
                 Me.oReportItems.CreateItems()
             End If
 
-            oOutputApplication = New clsOutputApplication.clsExcelWB(Me, Me.strExcelImportFile)
+            If blnStopRecording = False Then
+                oOutputApplication = New clsOutputApplication.clsExcelWB(Me, Me.strExcelImportFile)
+            End If
             If blnStopRecording = False Then
                 Dim oOutputItems As New clsOutputItems(Me)
                 oOutputItems.StartPrinting()
             End If
             Me.oProcProject.oLORMEFENApp.oProgress.Deactivate()
-            Me.oOutputApplication.Visible = True
+            If blnStopRecording = False Then Me.oOutputApplication.Visible = True
 
         Finally
             ct.CurrentCulture = cc
