@@ -370,10 +370,13 @@ Friend MustInherit Class clsOutputApplication
                             oPoint = New clsGroupPoint(enmGroupPointType.BeginPoint, CType(_exApp.ActiveCell.Offset(intOffset, 0), Excel.Range).Address())
                             colGroupPointQueue.Enqueue(oPoint)
                         Case enmGroupPointType.EndPoint
-                            ' The queue is first-in-first-out, so an end point closes the oldest
-                            ' open begin point rather than the most recent one. An end point with
+                            ' The queue is rotated so that an end point closes the most recent
+                            ' open begin point, leaving the others in order. An end point with
                             ' no begin point queued makes Dequeue throw, and the Catch below then
                             ' turns grouping off.
+                            For intRotate As Integer = 1 To colGroupPointQueue.Count - 1
+                                colGroupPointQueue.Enqueue(colGroupPointQueue.Dequeue())
+                            Next
                             oPoint = CType(colGroupPointQueue.Dequeue(), clsGroupPoint)
                             If oPoint.PointType = enmGroupPointType.BeginPoint Then
                                 ' Rows from the stored begin address down to the offset end cell
