@@ -123,8 +123,10 @@ Friend Class clsPageProperties
         If Not xnoTextSection Is Nothing Then
             GetGeneralSettingsNode = xnoTextSection
         Else
-            xnoTextSection = xmlPageDoc.CreateNode(XmlNodeType.Element, strTextSection, "")
-            xmlPageDoc.DocumentElement.AppendChild(xnoTextSection)
+            Dim xmlDoc As XmlDocument = xmlPageDoc
+            If xmlDoc Is Nothing Then Return Nothing
+            xnoTextSection = xmlDoc.CreateNode(XmlNodeType.Element, strTextSection, "")
+            xmlDoc.DocumentElement.AppendChild(xnoTextSection)
             GetGeneralSettingsNode = xnoTextSection
         End If
     End Function
@@ -142,7 +144,7 @@ Friend Class clsPageProperties
 				oPage.vpaVisPage.PageSheet.CellsU(strInvisible).Formula = "-1"
 			End If
 			' The text is wrapped in double quotes so that the cell formula is a string literal.
-			oPage.vpaVisPage.PageSheet("Prop." & strPropRowName).Formula = Convert.ToChar(34) & XmlStringToShape(strXML) & Convert.ToChar(34)
+			oPage.vpaVisPage.PageSheet.Cells("Prop." & strPropRowName).Formula = Convert.ToChar(34) & XmlStringToShape(strXML) & Convert.ToChar(34)
 		Catch ex As Exception
 			' Write failures only produce a debugging message. The user is not told.
 			oPage.oDoc.oProject.oLORMEFENApp.Show_Debugging_Message(enmDebugMessageType.Events, "Fehler in ""StoreXML""", "")
