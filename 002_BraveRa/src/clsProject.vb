@@ -118,7 +118,7 @@ Public Class clsProject
                 blnMultifile = True
                 Exit Property
             End If
-            blnMultifile = True
+            blnMultifile = False
         End Get
     End Property
 
@@ -252,8 +252,8 @@ Public Class clsProject
         Dim oDoc As clsDocument
         For intCounter = 0 To intKeys.Length - 1
             oDoc = CType(Me.colDocuments(intKeys(intCounter)), clsDocument)
-            ' Only REP documents are left open here.
-            If oDoc.oenmDocType <> enmDocType.REP Then
+            ' Only the master document is left open here.
+            If oDoc IsNot Me.oMasterDoc Then
                 oDoc.Close()
             End If
         Next
