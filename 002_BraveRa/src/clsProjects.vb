@@ -91,6 +91,7 @@ Friend Class clsProjects
         End If
         ' Projekt suchen
         oProject = GetProject(doc.oVisDocProps.strDocUniqueID)
+        If oProject Is Nothing Then Exit Sub
         ' Seite dem Projekt zuweisen
         oProject.AddDocument(doc.oVisDoc)
 
