@@ -183,7 +183,7 @@ Friend Class clsShapeField
 
         Try
             'Ermittle Relationstring und teile in die Einzelteil auf
-            Dim attRelation As Xml.XmlAttribute = xnoFieldLangNode.Attributes.GetNamedItem("Relation")
+            Dim attRelation As Xml.XmlAttribute = xnoFieldNode.Attributes.GetNamedItem("Relation")
             If attRelation Is Nothing Then
                 Return Nothing
             Else
@@ -585,7 +585,7 @@ Friend Class clsShapeField
             If oShapeTypeField.blnFixedContent Then
                 oShape.shaVisShape.Cells(strExportfield).Formula = Chr(34) & GetShapeCaption(oShapeTypeField.strText) & Chr(34)
             Else
-                oShape.shaVisShape.Cells(strExportfield).Formula = Chr(34) & Html_Decode(Value) & Chr(34)
+                oShape.shaVisShape.Cells(strExportfield).Formula = Chr(34) & Html_Decode(Value).Replace(Chr(34), Chr(34) & Chr(34)) & Chr(34)
             End If
         Catch ex As Exception
 
