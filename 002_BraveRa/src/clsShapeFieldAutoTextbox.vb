@@ -230,8 +230,10 @@ Friend Class clsShapeFieldAutoTextbox
         Dim strAutoString As String = GetAutoContent()
         FieldControl.Text = strAutoString
         blnContentChanged = True
-        ' Both the master's shape and this shape are marked as changed.
-        oShape.colChangedShapes.AddShape(MasterField.oShape)
+        ' The master's shape, if there is one, and this shape are marked as changed.
+        If Not MasterField Is Nothing Then
+            oShape.colChangedShapes.AddShape(MasterField.oShape)
+        End If
         oShape.colChangedShapes.AddShape(oShape)
 
         If blnContentChanged Then
