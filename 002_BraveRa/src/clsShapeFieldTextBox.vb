@@ -219,7 +219,7 @@ Friend Class clsShapeFieldTextBox
             Else
                 'wenn multilingual, aber kein langnode vorhanden
 
-                If Me.Value.Length = 0 Then
+                If xnoFieldNode.SelectSingleNode("*") Is Nothing AndAlso Me.Value.Length = 0 Then
                     oldValue = xnoFieldNode.InnerText
                     xnoFieldNode.InnerText = ""
                     Me.Value = oldValue

@@ -147,6 +147,10 @@ Public Class WindowJobTests
             frmPanel.mniAdjustShapes.PerformClick()
             Assert.DoesNotContain("Bogus", StoredXml(lst(0).shaVisShape))
             Assert.Contains("<Name><l1>Pumpe</l1></Name>", StoredXml(lst(0).shaVisShape))
+            ' With a content language that has no text yet, the other languages' texts stay.
+            oApp.oActiveProject.strActiveLang = "l2"
+            frmPanel.mniAdjustShapes.PerformClick()
+            Assert.Contains("<Name><l1>Pumpe</l1>", StoredXml(lst(0).shaVisShape))
 
             lst(1).colShapeFields.GetShapeField("Index").Value = "30"
             frmPanel.SaveAllShapesToolStripMenuItem.PerformClick()
