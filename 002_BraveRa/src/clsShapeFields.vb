@@ -21,37 +21,45 @@ Friend Class clsShapeFields
 
         Dim ofield As clsShapeTypeField
         Dim oShapeField As Object
-        Try
-            For Each ofield In Shape.oShapetype.colFields.Values
-                ' Option Compare Text makes these matches ignore case. A field type not listed
-                ' here gets no entry at all.
-                Select Case ofield.strFieldType
-                    Case "TextBox"
-                        If ofield.blnAutoContentField Then
-                            oShapeField = New clsShapeFieldAutoTextbox(Shape, ofield)
+        Dim blnRetry As Boolean
+        For Each ofield In Shape.oShapetype.colFields.Values
+            Do
+                blnRetry = False
+                Try
+                    ' Option Compare Text makes these matches ignore case. A field type not listed
+                    ' here gets no entry at all.
+                    Select Case ofield.strFieldType
+                        Case "TextBox"
+                            If ofield.blnAutoContentField Then
+                                oShapeField = New clsShapeFieldAutoTextbox(Shape, ofield)
+                                Add(ofield.strXMLFieldName, oShapeField)
+                            Else
+                                oShapeField = New clsShapeFieldTextBox(Shape, ofield)
+                                Add(ofield.strXMLFieldName, oShapeField)
+                            End If
+                        Case "EditableGrid"
+                            oShapeField = New clsShapeFieldEditableGrid(Shape, ofield)
                             Add(ofield.strXMLFieldName, oShapeField)
-                        Else
-                            oShapeField = New clsShapeFieldTextBox(Shape, ofield)
+                        Case "SelectableEditableGrid"
+                            oShapeField = New clsShapeFieldSelEditableGrid(Shape, ofield)
                             Add(ofield.strXMLFieldName, oShapeField)
-                        End If
-                    Case "EditableGrid"
-                        oShapeField = New clsShapeFieldEditableGrid(Shape, ofield)
-                        Add(ofield.strXMLFieldName, oShapeField)
-                    Case "SelectableEditableGrid"
-                        oShapeField = New clsShapeFieldSelEditableGrid(Shape, ofield)
-                        Add(ofield.strXMLFieldName, oShapeField)
-                    Case "ComboBox"
-                        oShapeField = New clsShapeFieldCombobox(Shape, ofield)
-                        Add(ofield.strXMLFieldName, oShapeField)
-                End Select
-            Next
-        Catch ex As Exception
-            ' Any exception, including a duplicate strXMLFieldName, ends the loop, so the fields
-            ' after it are missing. The clicked button is not evaluated.
-            MessageBox.Show(GetText(8) & Environment.NewLine & ex.Message, "",
-                           MessageBoxButtons.AbortRetryIgnore, MessageBoxIcon.Error)
-
-        End Try
+                        Case "ComboBox"
+                            oShapeField = New clsShapeFieldCombobox(Shape, ofield)
+                            Add(ofield.strXMLFieldName, oShapeField)
+                    End Select
+                Catch ex As Exception
+                    ' Any exception, including a duplicate strXMLFieldName, shows the dialog. Abort
+                    ' ends the loop, Retry creates the field again and Ignore skips it.
+                    Select Case MessageBox.Show(GetText(8) & Environment.NewLine & ex.Message, "",
+                                   MessageBoxButtons.AbortRetryIgnore, MessageBoxIcon.Error)
+                        Case DialogResult.Abort
+                            Exit For
+                        Case DialogResult.Retry
+                            blnRetry = True
+                    End Select
+                End Try
+            Loop While blnRetry
+        Next
     End Sub
 
 
