@@ -77,6 +77,7 @@ Public Class clsUserButtonBar
                 colButtons.Add(c)
             End If
         Next
+        Call AllocateButtons()
     End Sub
 
 #End Region
