@@ -33,7 +33,7 @@ Public Class clsUserFileBrowserControl
 
     Friend Property Filter() As String
         Get
-            Return openFileDialog1.FileName
+            Return openFileDialog1.Filter
         End Get
         Set(ByVal Value As String)
             Try
