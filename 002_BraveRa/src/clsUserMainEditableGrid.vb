@@ -566,19 +566,19 @@ Partial Friend Class clsUserMainEditableGrid
     End Sub
 
     Private Sub DeleteRows(ByVal dgv As DataGridView, ByVal intRowNumberNeeded As Integer)
-        Try
-            Dim i As Integer
-            Dim strDelRowId As String
-            ' This runs from the end backwards so the indices still to visit stay valid. Each row
-            ' raises event_RowDeleted before removal. Any exception stops the loop and keeps the
-            ' remaining rows.
-            For i = dgv.Rows.Count To intRowNumberNeeded + 1 Step -1
+        Dim i As Integer
+        Dim strDelRowId As String
+        ' This runs from the end backwards so the indices still to visit stay valid. Each row
+        ' raises event_RowDeleted before removal. A row that raises an exception is kept and the
+        ' loop goes on with the next row.
+        For i = dgv.Rows.Count To intRowNumberNeeded + 1 Step -1
+            Try
                 strDelRowId = dgv.Rows(i - 1).Cells(0).Value.ToString
                 RaiseEvent event_RowDeleted(strDelRowId)
                 dgv.Rows.Remove(dgv.Rows(i - 1))
-            Next
-        Catch ex As Exception
-        End Try
+            Catch ex As Exception
+            End Try
+        Next
     End Sub
 
     ''' <summary>
@@ -680,6 +680,7 @@ Partial Friend Class clsUserMainEditableGrid
         Dim elHtml As HtmlElement
         elHtml = brwWebBrowser.Document.Body
         parseHtmlChildElements(elHtml, True, False)
+        brwWebBrowser.Dispose()
         strTableString = strTableString.Replace(cstrRealTab, Convert.ToChar(9))
         MessageBox.Show(UTF82Str(strTableString))
     End Sub
@@ -750,7 +751,7 @@ Partial Friend Class clsUserMainEditableGrid
     End Sub
 
     Private Sub Parse_Attributes(ByRef oSpanEl As System.Windows.Forms.HtmlElement, Optional ByVal blnInsideTable As Boolean = False)
-        Dim strAttributes() As String = oSpanEl.Style.Split(",")
+        Dim strAttributes() As String = oSpanEl.Style.Split(";")
         If strAttributes.Length <> 0 Then
             For i As Integer = 0 To strAttributes.Length - 1
                 If strAttributes(i).Contains("tab") Then
