@@ -106,11 +106,17 @@ Public Class clsUserOptBar
         Dim bmp As New Bitmap(Me.Width, Me.Height)
         Dim g As Graphics = Graphics.FromImage(bmp)
         Dim p As New Pen(Color.Gray, 1)
+        Dim cg As Graphics = CreateGraphics()
 
         ' At height 58 the lines fall on rows 56 and 57, just below the 56-pixel buttons.
-        CreateGraphics.DrawLine(p, 0, Me.Height - 2, Me.Width, Me.Height - 2)
+        cg.DrawLine(p, 0, Me.Height - 2, Me.Width, Me.Height - 2)
+        p.Dispose()
         p = New Pen(Color.White, 1)
-        CreateGraphics.DrawLine(p, 0, Me.Height - 1, Me.Width, Me.Height - 1)
+        cg.DrawLine(p, 0, Me.Height - 1, Me.Width, Me.Height - 1)
+        p.Dispose()
+        cg.Dispose()
+        g.Dispose()
+        bmp.Dispose()
     End Sub
 
     Private Sub clsUserOptBar_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
