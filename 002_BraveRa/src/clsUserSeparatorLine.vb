@@ -29,9 +29,15 @@ Public Class clsUserSeparatorLine
             penColor = New System.Drawing.Pen(System.Drawing.Color.Gray, 1)
             ' A gray line at y=7 above a white line at y=8 gives the engraved look, centred in the
             ' default height of 15.
-            .CreateGraphics.DrawLine(penColor, 0, 7, Me.Width, 7)
+            grfCurrent = .CreateGraphics
+            grfCurrent.DrawLine(penColor, 0, 7, Me.Width, 7)
+            penColor.Dispose()
             penColor = New System.Drawing.Pen(System.Drawing.Color.White, 1)
-            .CreateGraphics.DrawLine(penColor, 0, 8, Me.Width, 8)
+            grfCurrent.DrawLine(penColor, 0, 8, Me.Width, 8)
+            penColor.Dispose()
+            grfCurrent.Dispose()
+            grfBuffer.Dispose()
+            picBuffer.Dispose()
         End With
 	End Sub
 End Class
