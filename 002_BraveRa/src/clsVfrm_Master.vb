@@ -31,6 +31,8 @@ Public Class clsVfrm_Master
     End Sub
 
     Friend Sub Close()
+        timCheckWindowStatus.Stop()
+        timCheckWindowStatus.Dispose()
         oForm = Nothing
         ' ovWin must not be Nothing here.
         ovWin.Close()
@@ -40,7 +42,7 @@ Public Class clsVfrm_Master
         ovWin = CreateWindow()
         CreateNewFormInWindow()
         With timCheckWindowStatus
-            ' Polls every 100 ms while this object lives.
+            ' Polls every 100 ms until Close is called.
             .Interval = 100
             .Enabled = True
         End With
