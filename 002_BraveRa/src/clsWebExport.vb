@@ -60,17 +60,18 @@ Public Class clsWebExport
         End Get
     End Property
     ''' <summary>
-    ''' Returns True whenever the check runs without an exception. Only an exception yields False,
-    ''' and then the export opens the chosen page directly instead of index.html.
+    ''' Returns True when the project is exported in multifile mode with more than one document.
+    ''' Otherwise, or on an exception, it yields False, and then the export opens the chosen page
+    ''' directly instead of index.html.
     ''' </summary>
     Private ReadOnly Property blnFrameWorkNeeded() As Boolean
         Get
             Try
                 If oProject.blnMultifile And oProject.colDocuments.Count > 1 Then
-
+                    Return True
                 End If
 
-                Return True
+                Return False
 
             Catch ex As Exception
                 Return False
@@ -441,7 +442,7 @@ Public Class clsWebExport
         ' document count minus one.
         For intNo As Integer = 1 To intVisDocs - 1
             strFilename = Me.ExportPath & Me.ExportFilename & "-" & intNo.ToString & ".html"
-            If System.IO.File.Exists(strFilename) = False Then
+            If System.IO.File.Exists(strFilename) = True Then
                 oProject.oLORMEFENApp.Show_Debugging_Message(enmDebugMessageType.Information, "Export2: " & strFilename, "")
                 Call GetFileEntry(strFilename, strFileContents)
             End If
@@ -511,25 +512,30 @@ Public Class clsWebExport
     Private Sub GetFileEntry(ByVal strFilename As String, ByRef Zeilen As List(Of String), Optional ByRef RowNumbers As List(Of Integer) = Nothing)
         ' Errors do not propagate to the caller. Lines collected before an error stay in the
         ' lists.
-        On Error Resume Next
-        Dim intRowNumber As Integer = 0
+        Dim srRead As System.IO.StreamReader = Nothing
+        Try
+            Dim intRowNumber As Integer = 0
 
-        Dim srRead As New System.IO.StreamReader(strFilename)
-        While Not srRead.EndOfStream
-            intRowNumber += 1
-            Dim strLine As String = srRead.ReadLine()
-            If BeginsWith(strLine, "new FileEntry") = True Then
-                ' RowNumbers is optional. Callers that pass Nothing get only the entry lines.
-                If RowNumbers IsNot Nothing Then
-                    RowNumbers.Add(intRowNumber)
+            srRead = New System.IO.StreamReader(strFilename)
+            While Not srRead.EndOfStream
+                intRowNumber += 1
+                Dim strLine As String = srRead.ReadLine()
+                If BeginsWith(strLine, "new FileEntry") = True Then
+                    ' RowNumbers is optional. Callers that pass Nothing get only the entry lines.
+                    If RowNumbers IsNot Nothing Then
+                        RowNumbers.Add(intRowNumber)
+                    End If
+                    ' Trailing commas are stripped so that UpdateFileEntries can place them itself.
+                    RightTrimKomma(strLine)
+                    Zeilen.Add(strLine)
                 End If
-                ' Trailing commas are stripped so that UpdateFileEntries can place them itself.
-                RightTrimKomma(strLine)
-                Zeilen.Add(strLine)
-            End If
-        End While
-        srRead.Close()
-        srRead.Dispose()
+            End While
+            srRead.Close()
+            srRead.Dispose()
+        Catch ex As Exception
+        Finally
+            If srRead IsNot Nothing Then srRead.Dispose()
+        End Try
 
     End Sub
     ''' <summary>

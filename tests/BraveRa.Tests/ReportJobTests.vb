@@ -125,7 +125,8 @@ Public Class ReportJobTests
     <Fact>
     Public Sub WebExportWritesThePagesAndTheFramework()
         Dim strFolder As String = NewFolder()
-        Dim oApp As clsApplication = StartWorking(NewFctDrawing(strFolder, "Pump", "Valve"))
+        ' The framework with a tab per document is built for a project of more than one drawing.
+        Dim oApp As clsApplication = StartWorking(NewFctDrawing(strFolder, "Pump", "Valve", "Pipe 1/2"""), LifecycleJobTests.NewPart(strFolder, "Part.vsdx", "FCT"))
         Try
             Dim strWeb As String = Path.Combine(strFolder, "web")
             Directory.CreateDirectory(strWeb)
@@ -133,14 +134,17 @@ Public Class ReportJobTests
             Dim oExport As New clsWebExport(oApp.oActiveProject)
             oExport.ExportPathAndFile = Path.Combine(strWeb, "plan.html")
             oExport.StartExport()
-            For Each strName As String In {"plan.html", "plan_1.png", "plan_frameset.js", "index.html", "topframe.html", "lormefen.png"}
+            For Each strName As String In {"plan.html", "plan_1.png", "plan_frameset.js", "plan-1.html", "index.html", "topframe.html", "lormefen.png"}
                 Assert.True(File.Exists(Path.Combine(strWeb, strName)), strName)
             Next
             ' The page's shapes with their exported fields, and a tab per document in the top frame.
             Dim strData As String = File.ReadAllText(Path.Combine(strWeb, "plan_data.xml"))
             Assert.Contains("<Prop Name=""Name"" Label=""0"" Value=""Pump""", strData)
             Assert.Contains("Value=""Valve""", strData)
-            Assert.Contains("LoadFrame(1, './plan.html');", File.ReadAllText(Path.Combine(strWeb, "topframe.html")))
+            Assert.Contains("Value=""Pipe 1/2&quot;""", strData)
+            Dim strTop As String = File.ReadAllText(Path.Combine(strWeb, "topframe.html"))
+            Assert.Contains("LoadFrame(1, './plan.html');", strTop)
+            Assert.Contains("LoadFrame(2, './plan-1.html');", strTop)
         Finally
             CloseAll(oApp)
         End Try
