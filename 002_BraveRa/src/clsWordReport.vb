@@ -56,13 +56,17 @@ Friend Class clsWdRepTemplates
 
         For Each oFile In oFiles
 
+            ' Cleared first, so that a file that fails to load leaves Nothing and is skipped.
+            oTemplate = Nothing
             oTemplate = New clsWdRepTemplate(oFile.FullName)
-            ' Example: "Offer.wmt" found as the third file gets the key "Offer.wmt2".
-            strKey = oFile.Name & intKey.ToString
-            Me.Add(strKey, oTemplate)
-            ReDim Preserve KeyIndexTable(intKey)
-            KeyIndexTable(intKey) = strKey
-            intKey += 1
+            If Not oTemplate Is Nothing Then
+                ' Example: "Offer.wmt" found as the third file gets the key "Offer.wmt2".
+                strKey = oFile.Name & intKey.ToString
+                Me.Add(strKey, oTemplate)
+                ReDim Preserve KeyIndexTable(intKey)
+                KeyIndexTable(intKey) = strKey
+                intKey += 1
+            End If
 
         Next
 
@@ -150,6 +154,11 @@ Friend Class clsWordReport
         If Not blnStopRecording Then
             oReportItems = New clsReportTypeItems(Me)
             oReportItems.CreateItems()
+        End If
+
+        If blnStopRecording Then
+            oProcProject.oLORMEFENApp.oProgress.Deactivate()
+            Exit Sub
         End If
 
         oOutputApplication = New clsOutputApplication.clsWordDoc(Me.strWordDot)
