@@ -128,7 +128,7 @@ Friend Class frm_Debugging
 
             txtDebugInfo1.Text += Environment.NewLine & "referenced childs: " & oLORMEFENApp.oActiveProject.oActiveDocument.oActiveShape.colChildShapes.Count
             txtDebugInfo1.Text += Environment.NewLine
-            txtDebugInfo1.Text += "Rows im Shape: " & CType(oLORMEFENApp.oActiveProject.oMasterDoc.oActiveShape.colShapeFields.Item("Descriptions"), clsShapeFieldEditableGrid).DataRows.Count.ToString
+            txtDebugInfo1.Text += "Rows im Shape: " & CType(oLORMEFENApp.oActiveProject.oActiveDocument.oActiveShape.colShapeFields.Item("Descriptions"), clsShapeFieldEditableGrid).DataRows.Count.ToString
 
         End If
 
