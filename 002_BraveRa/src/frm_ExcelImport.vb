@@ -120,7 +120,8 @@ Public Class frm_ExcelImport
                 Exit Sub
             End If
         Catch ex As Exception
-
+            fbcExcelImportFile.txtFullPath.BackColor = Color.Red
+            Exit Sub
         End Try
 
         Dim oExcImp As clsExcelImport
