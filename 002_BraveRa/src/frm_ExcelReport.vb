@@ -93,6 +93,7 @@ Public Class frm_ExcelReport
         ' read file names from strSearchPath into combobox and strExcelTemplates
         Dim oFile As System.IO.FileInfo
         Dim i As Integer
+        If String.IsNullOrEmpty(strSearchPath) OrElse Not Directory.Exists(strSearchPath) Then Return
         ' Root paths such as "C:\" keep their backslash; only longer paths lose a trailing one.
         If strSearchPath.EndsWith("\") And strSearchPath.Length > 3 Then strSearchPath = strSearchPath.Substring(0, strSearchPath.Length - 1)
         For Each oFile In New System.IO.DirectoryInfo(strSearchPath).GetFiles(strFileSearchPath)
@@ -176,7 +177,7 @@ Public Class frm_ExcelReport
         End If
 
         ' get the selected template
-        oSelectedTemplate = colExcelTemplates.GetTemplate(colExcelTemplates.KeyIndexTable(cmbFormatTemplate.SelectedIndex))
+        If cmbFormatTemplate.SelectedIndex >= 0 Then oSelectedTemplate = colExcelTemplates.GetTemplate(colExcelTemplates.KeyIndexTable(cmbFormatTemplate.SelectedIndex))
         If oSelectedTemplate Is Nothing Then
             MessageBox.Show("Kein Berichtstemplate ausgewählt.", "Error", _
                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
