@@ -17,6 +17,7 @@ Public Class frm_Macro
             Return strMakro
         End Get
         Set(ByVal value As String)
+            strMakro = value
 
             ' Option Compare Text makes these matches case-insensitive, so "New" selects the "new"
             ' variant. Any other value shows a message and leaves the label and text box
@@ -32,7 +33,7 @@ Public Class frm_Macro
                     TextBox1.Text = "Option Explicit" & Environment.NewLine & _
                     "Public oLORMEFENStart As Object" & Environment.NewLine & Environment.NewLine & _
                     "Public Sub OpenLORMEFENAddon()" & Environment.NewLine & Environment.NewLine & _
-                    "   oLORMEFENStart = CreateObject(""OBRODORSoftwareAtlas.LORMEFENStart"")" & Environment.NewLine & _
+                    "   Set oLORMEFENStart = CreateObject(""OBRODORSoftwareAtlas.LORMEFENStart"")" & Environment.NewLine & _
                     "   oLORMEFENStart.LoadAddon()" & Environment.NewLine & _
                     "End Sub" & Environment.NewLine & Environment.NewLine & _
                     "Private Sub Document_DocumentCreated(ByVal doc As IVDocument)" & Environment.NewLine & _
@@ -97,7 +98,7 @@ Public Class frm_Macro
 
                     TextBox1.Text = TextBox1.Text & Environment.NewLine & _
                             "Public Sub OpenLORMEFENAddon()" & Environment.NewLine & _
-                            "   oLORMEFENStart = CreateObject(""OBRODORSoftwareAtlas.LORMEFENStart"")" & Environment.NewLine & _
+                            "   Set oLORMEFENStart = CreateObject(""OBRODORSoftwareAtlas.LORMEFENStart"")" & Environment.NewLine & _
                             "   oLORMEFENStart.LoadAddon" & Environment.NewLine & _
                             "End Sub" & Environment.NewLine
 
