@@ -10,6 +10,10 @@ Public Class frm_MasterCopy
         On Error Resume Next
         cmbSourceProj.Items.Clear()
         cmbTargetProj.Items.Clear()
+        lblSourcePage.Text = ""
+        lblSourceProj.Text = ""
+        lblTargetPage.Text = ""
+        lblTargetProj.Text = ""
         Dim strSection As String
         Dim enuSection As Collections.IEnumerator
         ' The same project keys fill both lists, so any open project can be picked as source or
@@ -27,15 +31,12 @@ Public Class frm_MasterCopy
         If TypeOf enuSection Is IDisposable Then
             TryCast(enuSection, IDisposable).Dispose()
         End If
-        lblSourcePage.Text = ""
-        lblSourceProj.Text = ""
-        lblTargetPage.Text = ""
-        lblTargetProj.Text = ""
 
     End Sub
 
     Private ReadOnly Property SelSourceProj() As clsProject
         Get
+            If cmbSourceProj.SelectedItem Is Nothing Then Return Nothing
             Dim oProj As clsProject = oLORMEFENApp.colProjects.GetProject(cmbSourceProj.SelectedItem.ToString)
             If oProj IsNot Nothing Then
                 Return oProj
@@ -46,6 +47,7 @@ Public Class frm_MasterCopy
     End Property
     Private ReadOnly Property SelTargetProj() As clsProject
         Get
+            If cmbTargetProj.SelectedItem Is Nothing Then Return Nothing
             Dim oProj As clsProject = oLORMEFENApp.colProjects.GetProject(cmbTargetProj.SelectedItem.ToString)
             If oProj IsNot Nothing Then
                 Return oProj

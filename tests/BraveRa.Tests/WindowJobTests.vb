@@ -248,8 +248,6 @@ Public Class WindowJobTests
             frmPanel.mniTurnBack.PerformClick()
             WhenShown(Of frm_MasterCopy)(Sub(frm)
                                              lstShown.Add(frm.Name)
-                                             frm.cmbSourcePage.SelectedIndex = -1
-                                             frm.cmbSourcePage.SelectedIndex = 0
                                              strSourcePage = frm.lblSourcePage.Text
                                              frm.Close()
                                          End Sub)
