@@ -342,7 +342,7 @@ Public Class frm_OBRODORAddons
             ' Anzeige: Eintrag (alles was i.d. Choice steht):
             e.DrawBackground()
             With e.Graphics
-                .DrawString(ot.strName, objFont, objBrush, e.Bounds.X, e.Bounds.Y)
+                .DrawString(ot.strName, objFont, objBrush, New RectangleF(e.Bounds.X, e.Bounds.Y, 50, e.Bounds.Height))
                 ' The middle column starts 50 px in and leaves 82 px at the right; the caption
                 ' starts 80 px before the right edge.
                 .DrawString(ot.strName, objFont, objBrush, New RectangleF(e.Bounds.X + 50, e.Bounds.Y, e.Bounds.Right - e.Bounds.X - 132, e.Bounds.Height))
@@ -503,9 +503,9 @@ Public Class frm_OBRODORAddons
         Dim intDiffY As Integer = CInt(oShape.shaVisShape.Cells("PinY")(Visio.VisUnitCodes.visMillimeters)) - CInt(oMaster.shaVisShape.Cells("PinY")(Visio.VisUnitCodes.visMillimeters))
         intDiffY = System.Math.Abs(intDiffY)
 
-        ' If Y is within tolerance, X is ignored. Otherwise the sum of both differences must be at
+        ' If both X and Y are within tolerance, True. Otherwise the sum of both differences must be at
         ' most twice the tolerance.
-        If intDiffY <= intToleranz Then
+        If intDiffX <= intToleranz AndAlso intDiffY <= intToleranz Then
             Return True
         Else
             If intDiffX + intDiffY = 0 Then
@@ -562,10 +562,12 @@ Public Class frm_OBRODORAddons
             If oActiveShape.oShapetype.strName = "FCT" Then
                 If oActiveShape.oPage.IsMaster Then
                     Try
-                        ' If reading fails, the text and button keep their previous state.
+                        ' If reading fails, the text is cleared and the button disabled.
                         Me.txtGridImportContent.Text = oShape.colShapeFields.GetShapeField("Descriptions").Value
                         Me.btnImport.Enabled = True
                     Catch ex As Exception
+                        Me.txtGridImportContent.Text = ""
+                        Me.btnImport.Enabled = False
                     End Try
                 Else
                     Me.txtGridImportContent.Text = ""
@@ -670,13 +672,13 @@ Public Class frm_OBRODORAddons
             ' Sort="1"><Description><l1>a</l1></Description></A1><A2 Sort="2">...b...</A2>.
             strAppendix = strAppendix & "<A" & intAppendix.ToString & " Sort=""" & intAppendix.ToString & """>"
             strAppendix = strAppendix & "<Description>"
-            strAppendix = strAppendix & "<l1>" & TrimString(arrInput(z)) & "</l1>"
+            strAppendix = strAppendix & "<l1>" & System.Security.SecurityElement.Escape(TrimString(arrInput(z))) & "</l1>"
             strAppendix = strAppendix & "</Description>"
             strAppendix = strAppendix & "</A" & intAppendix.ToString & ">"
         Next
 
         ' Replaces the whole content of the Descriptions master field, so earlier entries are
-        ' lost. Line text goes in as raw markup and must itself be valid XML content.
+        ' lost. Line text is escaped so it goes in as XML text content.
         Me.oActiveShape.colShapeFields.GetShapeField("Descriptions").MasterField.xnoFieldNode.InnerXml = strAppendix
 
         ' Feld aktualisieren:
