@@ -68,6 +68,8 @@ Friend Class frm_PageProps
     ''' master page that holds shapes cannot be switched back, so the standard option is disabled.
     ''' </summary>
     Private Sub Check_Selection()
+        lblHeader.Text = ""
+        txtMessage.Text = ""
         If Not oPage.IsMaster And rbtMasterPage.Checked And oPage.oDoc.blnContainsMasterpage Then
             ' Checked is changing between True and False so only False is checked here
             lblHeader.Text = GetCaption("rbtMasterPage")
