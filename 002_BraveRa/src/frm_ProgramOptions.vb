@@ -109,7 +109,7 @@ Public Class frm_ProgramOptions
         ' includes\flags beside the assembly.
         If ImageList1.Images(strCountry) IsNot Nothing Then
 
-            Me.pctCountry.Image = ImageList1.Images(strCountry)
+            Me.SetCountryImage(ImageList1.Images(strCountry))
 
         Else
 
@@ -127,13 +127,13 @@ Public Class frm_ProgramOptions
                 ' If no file is found, the noFlag.png image from ImageList1 is shown.
                 If Not System.IO.File.Exists(strFilePath) Then
                     ' to avoid null reference error
-                    pctCountry.Image = ImageList1.Images("noFlag.png")
+                    Me.SetCountryImage(ImageList1.Images("noFlag.png"))
                     Exit Sub
                 End If
 
                 Dim pctImage As Image = Image.FromFile(strFilePath)
                 If pctImage IsNot Nothing Then
-                    Me.pctCountry.Image = pctImage
+                    Me.SetCountryImage(pctImage)
                 End If
 
             Catch ex As Exception
@@ -143,6 +143,14 @@ Public Class frm_ProgramOptions
         End If
 
 
+    End Sub
+
+    Private Sub SetCountryImage(ByVal pctNew As Image)
+        Dim pctOld As Image = Me.pctCountry.Image
+        Me.pctCountry.Image = pctNew
+        If pctOld IsNot Nothing AndAlso pctOld IsNot pctNew Then
+            pctOld.Dispose()
+        End If
     End Sub
 
     Private Sub FormLevelKeyHandle(ByVal o As Object, ByVal e As KeyEventArgs)
