@@ -216,6 +216,10 @@ Public Class frm_ProjectExplorer
         Refresh_GridRows()
     End Sub
 
+    Private Sub frm_ProjectExplorer_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        oProject = Nothing
+    End Sub
+
 End Class
 
 Class clsMetadataField
@@ -262,7 +266,7 @@ Class clsMetadataField
         Dim xnoMetadataNode As Xml.XmlNode
         Dim oDoc = oFieldCollection.oProjectSettings.xmlProjectDoc
 
-        xnoMetadataNode = oDoc.SelectSingleNode(strNodeName)
+        xnoMetadataNode = Me.oFieldCollection.xnoMetadataSectionNode.SelectSingleNode(strNodeName)
         If xnoMetadataNode IsNot Nothing Then
             Return xnoMetadataNode
         Else
