@@ -57,7 +57,7 @@ Public Class frm_Renumber
             End If
         End If
         ' Typing is limited to six characters.
-        If txtInitialValue.Text.Length >= 6 Then e.Handled = True
+        If txtInitialValue.Text.Length >= 6 AndAlso intKeyChar <> Keys.Back Then e.Handled = True
 
     End Sub
     Private Sub txtIncrement_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtIncrement.KeyPress
@@ -68,7 +68,7 @@ Public Class frm_Renumber
                 e.Handled = True
             End If
         End If
-        If txtIncrement.Text.Length >= 6 Then e.Handled = True
+        If txtIncrement.Text.Length >= 6 AndAlso intKeyChar <> Keys.Back Then e.Handled = True
 
     End Sub
 
@@ -178,7 +178,10 @@ Public Class frm_Renumber
 
                 If Me.blnAllowUserToInputValues Then
                     'mit eingabe von Index und Increment:
-                    Me.oProject.oActiveDocument.oActivePage.colShapes.RenumAllAutoFields(oShapeType, CInt(Me.txtInitialValue.Text), CInt(Me.txtIncrement.Text))
+                    Dim intInitialValue As Integer
+                    Dim intIncrement As Integer
+                    If Not Integer.TryParse(Me.txtInitialValue.Text, intInitialValue) OrElse Not Integer.TryParse(Me.txtIncrement.Text, intIncrement) Then Exit Sub
+                    Me.oProject.oActiveDocument.oActivePage.colShapes.RenumAllAutoFields(oShapeType, intInitialValue, intIncrement)
                 Else
                     'indiziert nur die letzte shape (so wie früher, oder wie mit "main shape"):
                     Me.oProject.oActiveDocument.oActivePage.colShapes.RenumAllAutoFields(oShapeType, 9999999, 9999999)

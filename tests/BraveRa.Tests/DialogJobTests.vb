@@ -18,6 +18,22 @@ Public Class DialogJobTests
             Assert.Contains("<Index>45</Index>", StoredXml(oShapes(1)))
             Assert.Contains("<Index>5</Index>", StoredXml(oShapes(2)))
             Assert.Contains("<Index>25</Index>", StoredXml(oShapes(3)))
+
+            ' An emptied start value renumbers nothing and leaves the dialog open.
+            Dim exClick As Exception = Nothing
+            WhenShown(Of frm_Renumber)(Sub(dlg)
+                                           dlg.cmbShapetypes.SelectedItem = GetShapeCaption("FUN")
+                                           dlg.txtInitialValue.Text = ""
+                                           Try
+                                               dlg.btOK.PerformClick()
+                                           Catch ex As Exception
+                                               exClick = ex
+                                           End Try
+                                           dlg.Close()
+                                       End Sub)
+            Panel(oApp).mniRenumber.PerformClick()
+            Assert.Null(exClick)
+            Assert.Contains("<Index>45</Index>", StoredXml(oShapes(1)))
         Finally
             CloseAll(oApp)
         End Try
