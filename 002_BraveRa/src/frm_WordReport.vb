@@ -81,6 +81,7 @@ Public Class frm_WordReport
         End If
 
         oTemplateFolderContent = New IO.DirectoryInfo(strSearchPath)
+        If Not oTemplateFolderContent.Exists Then Exit Sub
         oFiles = oTemplateFolderContent.GetFiles(strFileSearchPath)
 
         For Each oFile In oFiles
@@ -91,7 +92,7 @@ Public Class frm_WordReport
                 ReDim Preserve strWordTemplates(iIndex + 1)
                 strWordTemplates(iIndex) = oFile.FullName
                 If oSelectedTemplate.strSelOfficeTemplName = oFile.Name Then
-                    cmbWordTemplate.SelectedItem = oFile.Name
+                    cmbWordTemplate.SelectedIndex = iIndex
                 End If
             End If
         Next
@@ -151,8 +152,10 @@ Public Class frm_WordReport
         End If
 
         'Template holen
-        strTemplName = colWordTemplates.KeyIndexTable(cmbFormatTemplate.SelectedIndex)
-        oTemplate = colWordTemplates.GetTemplate(strTemplName)
+        If cmbFormatTemplate.SelectedIndex >= 0 Then
+            strTemplName = colWordTemplates.KeyIndexTable(cmbFormatTemplate.SelectedIndex)
+            oTemplate = colWordTemplates.GetTemplate(strTemplName)
+        End If
 
         If oTemplate Is Nothing Then
             MessageBox.Show("Kein Berichtstemplate ausgewählt.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
