@@ -47,6 +47,7 @@ Module modHelpers
                     prc.Kill()
                 End If
             End If
+            prc.Dispose()
         Next
 
     End Sub
@@ -61,8 +62,9 @@ Module modHelpers
         Dim prc As System.Diagnostics.Process
         Dim sCheck As String
         Dim bSame As Boolean
+        Dim col = System.Diagnostics.Process.GetProcesses
 
-        For Each prc In System.Diagnostics.Process.GetProcesses
+        For Each prc In col
             sCheck = prc.MainModule.FileName.ToLower
 
             If bCompareFullPath Then
@@ -71,9 +73,13 @@ Module modHelpers
                 bSame = (sCheck.IndexOf("\" + sFilename.ToLower) > 0)
             End If
 
-            If bSame Then Return True
+            If bSame Then Exit For
+        Next
+        For Each prc In col
+            prc.Dispose()
         Next
 
+        Return bSame
     End Function
 
 End Module

@@ -1,6 +1,6 @@
 Option Compare Text
 Module modHelper
-    Private Declare Function GetBinaryType& Lib "kernel32" Alias "GetBinaryTypeA" (ByVal lpApplicationName As String, ByVal lpBinaryType As Long)
+    Private Declare Function GetBinaryType& Lib "kernel32" Alias "GetBinaryTypeA" (ByVal lpApplicationName As String, ByRef lpBinaryType As Integer)
 
     Private Const SCS_32BIT_BINARY As Long = 0              ' A Win32 based application
     Private Const SCS_64BIT_BINARY As Long = 6
@@ -132,9 +132,12 @@ Module modHelper
                 ' not match "myreport.xls". Both sides are lowercased.
                 bIsRunning = sMainModuleFileName.IndexOf("\" & sFilename.ToLower) > 0
             End If
-            If bIsRunning Then Return True
+            If bIsRunning Then Exit For
         Next prc
-        Return False
+        For Each prc In col
+            prc.Dispose()
+        Next prc
+        Return bIsRunning
     End Function
     ''' <summary>
     ''' Tests if LORMEFEN is executed as 32bit or 64bit 
@@ -143,10 +146,11 @@ Module modHelper
     ''' <remarks></remarks>
     Friend Function CheckIsFile32bit() As Boolean
 
-        Dim sFile As String = My.Application.Info.ProductName
-        Dim l As Long = GetBinaryType(sFile, 0&)
+        Dim sFile As String = System.Windows.Forms.Application.ExecutablePath
+        Dim lType As Integer
+        Dim l As Long = GetBinaryType(sFile, lType)
 
-        Return l <> 0
+        Return l <> 0 AndAlso lType = SCS_32BIT_BINARY
 
     End Function
 End Module
