@@ -126,6 +126,7 @@ Module modLocalization
                 End If
                 Return _strLang
             Catch ex As Exception
+                _strLang = Nothing
                 MessageBox.Show("Error found in the language settings")
                 Return Nothing
             End Try
@@ -140,6 +141,7 @@ Module modLocalization
         Dim astrView(1, 0) As String
         Dim i As Integer = 0
         Dim astrLang() As String = AvailableLanguages
+        If astrLang Is Nothing Then Return astrView
         For intCounter As Integer = 0 To astrLang.Length - 1
             ReDim Preserve astrView(1, i)
             astrView(0, i) = astrLang(intCounter)
@@ -298,7 +300,7 @@ Module modLocalization
       End If
     Else
       AttachFieldNode(xmlGlobalLangDoc.DocumentElement, Section)
-      Return GetCaptionString(Section, Key)
+      Return GetCaptionString(Section, Key, strLang)
     End If
 
   End Function
