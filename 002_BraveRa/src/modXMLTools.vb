@@ -135,7 +135,11 @@ Friend Module modXMLTools
             ' Selects comments anywhere in the document. An error stops the removal silently, and
             ' comments already removed stay removed.
             Dim xmlNodes As System.Xml.XmlNodeList = XmlDocument.SelectNodes("//comment()")
+            Dim commentNodes As New System.Collections.Generic.List(Of System.Xml.XmlNode)
             For Each node As System.Xml.XmlNode In xmlNodes
+                commentNodes.Add(node)
+            Next
+            For Each node As System.Xml.XmlNode In commentNodes
                 node.ParentNode.RemoveChild(node)
             Next
         Catch ex As Exception
