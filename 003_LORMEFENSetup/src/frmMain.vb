@@ -138,6 +138,7 @@ Public Class frmMain
         Dim pen As Pen
         Dim strg2 As Integer
         Dim dbl As Integer
+        Dim g As Graphics
 
         lft = 0
         top = 0
@@ -158,21 +159,24 @@ Public Class frmMain
 
         'Rand malen
         pen = New Pen(Color.White, strg2)
+        g = Me.CreateGraphics
 
         With Me
             ' Draws onto the form around the control's position, not inside it. For picBtn32Bit
             ' (176,162, 288x60) the top line runs from x 194 to 447 at y 162.
-            .CreateGraphics.DrawLine(pen, lft + cintRadius, top, lft + bo - cintRadius + 1, top) 'oben
-            .CreateGraphics.DrawLine(pen, lft + cintRadius, top + hoe, lft + bo - cintRadius + 1, top + hoe) 'unten
-            .CreateGraphics.DrawLine(pen, lft, top + cintRadius, lft, top + hoe - cintRadius + 1) 'links
-            .CreateGraphics.DrawLine(pen, lft + bo, top + cintRadius, lft + bo, top + hoe - cintRadius + 1) 'rechts
+            g.DrawLine(pen, lft + cintRadius, top, lft + bo - cintRadius + 1, top) 'oben
+            g.DrawLine(pen, lft + cintRadius, top + hoe, lft + bo - cintRadius + 1, top + hoe) 'unten
+            g.DrawLine(pen, lft, top + cintRadius, lft, top + hoe - cintRadius + 1) 'links
+            g.DrawLine(pen, lft + bo, top + cintRadius, lft + bo, top + hoe - cintRadius + 1) 'rechts
 
             'Ecken malen
-            .CreateGraphics.DrawArc(pen, lft, top, dbl, dbl, 180, 90) 'oben links
-            .CreateGraphics.DrawArc(pen, lft, top + hoe - 2 * cintRadius, dbl, dbl, 90, 90) 'unten links
-            .CreateGraphics.DrawArc(pen, lft + bo - 2 * cintRadius, top + hoe - 2 * cintRadius, dbl, dbl, 0, 90) 'unten rechts
-            .CreateGraphics.DrawArc(pen, lft + bo - 2 * cintRadius, top, dbl, dbl, 270, 90) 'oben rechts
+            g.DrawArc(pen, lft, top, dbl, dbl, 180, 90) 'oben links
+            g.DrawArc(pen, lft, top + hoe - 2 * cintRadius, dbl, dbl, 90, 90) 'unten links
+            g.DrawArc(pen, lft + bo - 2 * cintRadius, top + hoe - 2 * cintRadius, dbl, dbl, 0, 90) 'unten rechts
+            g.DrawArc(pen, lft + bo - 2 * cintRadius, top, dbl, dbl, 270, 90) 'oben rechts
         End With
+        g.Dispose()
+        pen.Dispose()
     End Sub
 #End Region
 
@@ -183,17 +187,21 @@ Public Class frmMain
 
         'Footer in Hintergrundfarbe darstellen
         H_Pen = New Pen(ccolBackground, 150)
+        Dim g As Graphics = Me.CreateGraphics
         With Me
             ' The 150-pixel pen is centred on the outline, so it fills a wide strip around the
             ' bottom edge instead of a thin frame.
-            Me.CreateGraphics.DrawRectangle(H_Pen, 0, .Height - 50, .Width, 50)
+            g.DrawRectangle(H_Pen, 0, .Height - 50, .Width, 50)
         End With
+        H_Pen.Dispose()
 
         H_Pen = New Pen(Color.White, 2)
         With Me
             ' White divider between the logo column (x 12 to 124) and the content.
-            .CreateGraphics.DrawLine(H_Pen, 140, 0, 140, .Height)
+            g.DrawLine(H_Pen, 140, 0, 140, .Height)
         End With
+        H_Pen.Dispose()
+        g.Dispose()
 
 
         ' Typeneigenschaften der Controls eintragen
