@@ -91,7 +91,7 @@ Friend Class frm_PageProps
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCancel.Click
+    Private Sub btCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCancel.Click
         Me.Close()
     End Sub
 End Class

@@ -132,7 +132,7 @@ Public Class frm_ProjectSettings
 
     End Sub
 
-    Private Sub ClsUserLangBox1_Load(sender As Object, e As EventArgs) Handles oUserLangBox1.Load
+    Private Sub oUserLangBox1_Load(sender As Object, e As EventArgs) Handles oUserLangBox1.Load
 
     End Sub
 

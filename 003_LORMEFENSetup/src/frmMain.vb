@@ -23,7 +23,7 @@ Public Class frmMain
     ''' </summary>
     Friend cintRadius As Integer = 18
     ''' <summary>
-    ''' Also used for the footer band in Form2_Paint and for the link label backgrounds.
+    ''' Also used for the footer band in frmMain_Paint and for the link label backgrounds.
     ''' </summary>
     Friend ccolBackground As System.Drawing.Color = System.Drawing.Color.FromArgb(180, 180, 185)
     ''' <summary>
@@ -34,7 +34,7 @@ Public Class frmMain
     Private str64bitSetupPath As String = "\64-Bit\setup.exe"
     Private strHelpFile As String = "\OBRODOR SoftwareAtlas 4.0 Hinweise zur Installation.pdf"
 
-    Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Reads the ini before styling the link labels, and fills Me.Text and lblText from it.
         init()
 
@@ -181,7 +181,7 @@ Public Class frmMain
 #End Region
 
 #Region "Event: Paint & Click einrichten"
-    Private Sub Form2_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub frmMain_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Dim H_Pen As Pen
 
 
@@ -211,19 +211,19 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub PictureBox6_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picBtn32Bit.MouseEnter
+    Private Sub picBtn32Bit_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picBtn32Bit.MouseEnter
         picBtn32Bit.Image = My.Resources.BtnKlBlue2
     End Sub
 
-    Private Sub PictureBox6_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picBtn32Bit.MouseLeave
+    Private Sub picBtn32Bit_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picBtn32Bit.MouseLeave
         picBtn32Bit.Image = My.Resources.BtnKlBlue
     End Sub
 
-    Private Sub PictureBox7_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picBtn64Bit.MouseEnter
+    Private Sub picBtn64Bit_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picBtn64Bit.MouseEnter
         picBtn64Bit.Image = My.Resources.BtnKlOra2
     End Sub
 
-    Private Sub PictureBox7_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picBtn64Bit.MouseLeave
+    Private Sub picBtn64Bit_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picBtn64Bit.MouseLeave
         picBtn64Bit.Image = My.Resources.BtnKlOra
     End Sub
 #End Region
