@@ -110,7 +110,7 @@ Public Class clsCalreRo
             strURL = strURL.Replace("[architecture]", _frmMainForm.enmFileType.ToString())
             Return strURL
         Catch ex As Exception
-            MessageBox.Show("Error while parsing URL" & Environment.NewLine & ex.Message.ToString)
+            MessageBox.Show("Error while parsing URL" & Environment.NewLine & ex.Message)
             Return strURL
         End Try
     End Function
@@ -161,7 +161,7 @@ Public Class clsCalreRo
         Try
             xmlVersionDoc.LoadXml(VersionXMLFileContent)
             Dim NodeVersion As XmlNode = xmlVersionDoc.DocumentElement.SelectSingleNode("version")
-            CurrentVersion = New Version(NodeVersion.InnerXml.ToString)
+            CurrentVersion = New Version(NodeVersion.InnerXml)
 
             For Each xnoNode As XmlNode In xmlVersionDoc.DocumentElement.SelectSingleNode("files").ChildNodes
                 Dim objurl As New clsURL(xnoNode)
@@ -169,7 +169,7 @@ Public Class clsCalreRo
             Next
 
         Catch ex As Exception
-            MessageBox.Show("Error Parsing " & Environment.NewLine & ex.Message.ToString)
+            MessageBox.Show("Error Parsing " & Environment.NewLine & ex.Message)
             Throw
         End Try
     End Sub

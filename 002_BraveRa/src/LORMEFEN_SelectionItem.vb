@@ -90,7 +90,7 @@ Friend Class clsReportTypeItems
         ElseIf TypeOf oObject Is String Then
             ' For a String the string itself is the type name; placeholders pass their type name
             ' this way.
-            strType = CType(oObject, String).ToString
+            strType = CType(oObject, String)
         End If
 
         GetTypeOfObject = strType

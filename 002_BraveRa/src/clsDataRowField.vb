@@ -80,7 +80,7 @@ Friend Class clsDataRowField
             _oRow.xmlRowNode.AppendChild(xnoRowField)
             Return xnoRowField
         Catch ex As Exception
-            MessageBox.Show("Error while creating fieldnode in DataRowField" & Environment.NewLine & ex.Message.ToString)
+            MessageBox.Show("Error while creating fieldnode in DataRowField" & Environment.NewLine & ex.Message)
             Return Nothing
         End Try
     End Function
@@ -100,7 +100,7 @@ Friend Class clsDataRowField
                 Return xnoFieldNode
             End If
         Catch ex As Exception
-            MessageBox.Show("Error1 while creating FieldLangNode: " & Environment.NewLine & ex.Message.ToString)
+            MessageBox.Show("Error1 while creating FieldLangNode: " & Environment.NewLine & ex.Message)
             Return Nothing
         End Try
     End Function
@@ -117,7 +117,7 @@ Friend Class clsDataRowField
                 Return xnoFieldNode
             End If
         Catch ex As Exception
-            MessageBox.Show("Error while creating FieldLangNode: " & Environment.NewLine & ex.Message.ToString)
+            MessageBox.Show("Error while creating FieldLangNode: " & Environment.NewLine & ex.Message)
             Return Nothing
         End Try
     End Function

@@ -210,7 +210,7 @@ Friend MustInherit Class clsOutputApplication
                 If oItem.blnContainsAttrib("colorindex") AndAlso oItem.intAttribValue("colorindex") <> 0 Then Format_Color(oItem.intAttribValue("colorindex"))
                 If oItem.blnContainsAttrib("backcolorindex") AndAlso oItem.intAttribValue("backcolorindex") <> 0 Then Format_BackColor(oItem.intAttribValue("backcolorindex"))
             Catch excpt As Exception
-                MessageBox.Show("Error in report style attributes!" & Environment.NewLine & excpt.Message.ToString)
+                MessageBox.Show("Error in report style attributes!" & Environment.NewLine & excpt.Message)
             End Try
         End Sub
         Private Sub Handle_RowColumn(ByRef oItem As clsOutputItems.clsRowColumn)
@@ -409,7 +409,7 @@ Friend MustInherit Class clsOutputApplication
                     End If
                 End If
             Catch eee As Exception
-                MessageBox.Show("Error while adding color" & Environment.NewLine & eee.Message.ToString)
+                MessageBox.Show("Error while adding color" & Environment.NewLine & eee.Message)
             End Try
         End Sub
     End Class

@@ -261,7 +261,7 @@ Friend Class clsPage
                     strResult = vpaVisPage.ID.ToString
                     strResult = LeadingZero(strResult, 15)
                 Case "Name"
-                    strResult = vpaVisPage.Name.ToString
+                    strResult = vpaVisPage.Name
                 Case Else
             End Select
             Return strResult

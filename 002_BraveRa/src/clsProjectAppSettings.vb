@@ -253,7 +253,7 @@ Friend Class clsProjectAppSettings
         Try
             Return xmlFieldNode.SelectSingleNode(strActivelangShortname).InnerText
         Catch ex As Exception
-            Return xmlFieldNode.Name.ToString
+            Return xmlFieldNode.Name
         End Try
     End Function
 End Class

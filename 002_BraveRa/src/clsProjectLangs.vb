@@ -180,7 +180,7 @@ Friend Class clsProjectLangs
             End Try
             If ActiveLanguage() Is Nothing AndAlso Count > 0 Then strActiveLang = Me(0).strLangID
         Catch ex As Exception
-            MessageBox.Show("Err_413" & Environment.NewLine & ex.Message.ToString)
+            MessageBox.Show("Err_413" & Environment.NewLine & ex.Message)
         End Try
     End Sub
     Private Sub CheckAddProjLang_old()
@@ -212,7 +212,7 @@ Friend Class clsProjectLangs
                 Next
             End If
         Catch ex As Exception
-            MessageBox.Show("CheckAddProjLang " & ex.Message.ToString)
+            MessageBox.Show("CheckAddProjLang " & ex.Message)
         End Try
 
     End Sub
@@ -243,7 +243,7 @@ Friend Class clsProjectLangs
             End If
             Return True
         Catch ex As Exception
-            MessageBox.Show("blnLAngSectionExist " & ex.Message.ToString)
+            MessageBox.Show("blnLAngSectionExist " & ex.Message)
             Return False
         End Try
     End Function

@@ -546,7 +546,7 @@ Friend Class clsShape
 
         vssShapelist = shaVisShape.SpatialNeighbors(enmRelType, dblXPos, 0)
 
-        oDoc.oLORMEFENApp.Show_Debugging_Message(enmDebugMessageType.Events, "CheckSpatialRelations; Shape: " & shaVisShape.Name.ToString & "  " & ID.ToString)
+        oDoc.oLORMEFENApp.Show_Debugging_Message(enmDebugMessageType.Events, "CheckSpatialRelations; Shape: " & shaVisShape.Name & "  " & ID.ToString)
 
         ' Durchsuchen aller Shapefields
         For Each oShapeField As clsShapeField In colShapeFields.Values
@@ -848,7 +848,7 @@ Friend Class clsShape
             UpdateVisibleShapeText()
             StoreXML()
         Catch ex As Exception
-            oDoc.oLORMEFENApp.Show_Debugging_Message(enmDebugMessageType.Errors, "AdaptXMLStrucutre in clsShape " & oPage.vpaVisPage.Name & "  " & shaVisShape.Name, ex.Message.ToString)
+            oDoc.oLORMEFENApp.Show_Debugging_Message(enmDebugMessageType.Errors, "AdaptXMLStrucutre in clsShape " & oPage.vpaVisPage.Name & "  " & shaVisShape.Name, ex.Message)
         End Try
     End Sub
 
@@ -931,7 +931,7 @@ Friend Class clsShape
                 blnKeyPressed = True
             End If
 
-            oDoc.oLORMEFENApp.Show_Debugging_Message(enmDebugMessageType.Events, "CheckSpatialRelations - Timer Tick ; Shape: " & shaVisShape.Name.ToString & "  " & blnKeyPressed.ToString & ID.ToString)
+            oDoc.oLORMEFENApp.Show_Debugging_Message(enmDebugMessageType.Events, "CheckSpatialRelations - Timer Tick ; Shape: " & shaVisShape.Name & "  " & blnKeyPressed.ToString & ID.ToString)
 
             If Not blnKeyPressed Then
                 timSRDelay.Enabled = False

@@ -435,7 +435,7 @@ Friend Class clsShapeField
                 _xnoFieldNode = Nothing
             End If
         Catch ex As Exception
-            MessageBox.Show("Error while deleting Node" & vbNewLine & ex.Message.ToString)
+            MessageBox.Show("Error while deleting Node" & vbNewLine & ex.Message)
         End Try
     End Sub
 
@@ -448,7 +448,7 @@ Friend Class clsShapeField
                 xnoField.InnerText = ""
             End If
         Catch ex As Exception
-            MessageBox.Show("Error while clearing Node" & vbNewLine & ex.Message.ToString)
+            MessageBox.Show("Error while clearing Node" & vbNewLine & ex.Message)
         End Try
     End Sub
 

@@ -37,7 +37,7 @@ Friend Class clsShapeFieldAutoTextbox
             Try
                 MasterField.xnoFieldLangNode.InnerText = value
             Catch ex As Exception
-                MessageBox.Show("Error while writing ShapeFieldValue" & System.Environment.NewLine & ex.Message.ToString)
+                MessageBox.Show("Error while writing ShapeFieldValue" & System.Environment.NewLine & ex.Message)
             End Try
         End Set
     End Property
@@ -45,7 +45,7 @@ Friend Class clsShapeFieldAutoTextbox
     Friend Overrides Property ValueOfLang(strLangID As String) As String
         Get
             Try
-                Return MasterField.xnoFieldLangNodeOfLang(strLangID).InnerText.ToString
+                Return MasterField.xnoFieldLangNodeOfLang(strLangID).InnerText
             Catch ex As Exception
                 Return ""
             End Try
@@ -54,7 +54,7 @@ Friend Class clsShapeFieldAutoTextbox
             Try
                 MasterField.xnoFieldLangNodeOfLang(strLangID).InnerText = value
             Catch ex As Exception
-                MessageBox.Show("Error while writing ShapeFieldValue" & System.Environment.NewLine & ex.Message.ToString)
+                MessageBox.Show("Error while writing ShapeFieldValue" & System.Environment.NewLine & ex.Message)
             End Try
         End Set
     End Property

@@ -32,7 +32,7 @@ Friend Class clsShapeFieldTextBox
 
             Catch ex As Exception
                 ' Write failures are only shown, not passed on; the stored value stays unchanged.
-                MessageBox.Show("Error while writing ShapeFieldValue" & Environment.NewLine & ex.Message.ToString)
+                MessageBox.Show("Error while writing ShapeFieldValue" & Environment.NewLine & ex.Message)
             End Try
         End Set
     End Property
@@ -41,7 +41,7 @@ Friend Class clsShapeFieldTextBox
         'Daten in einer bestimmten Sprachebene auslesen
         Get
             Try
-                Return MasterField.xnoFieldLangNodeOfLang(strLangID).InnerText.ToString
+                Return MasterField.xnoFieldLangNodeOfLang(strLangID).InnerText
             Catch ex As Exception
                 Return ""
             End Try
@@ -52,7 +52,7 @@ Friend Class clsShapeFieldTextBox
             Try
                 MasterField.xnoFieldLangNodeOfLang(strLangID).InnerText = value
             Catch ex As Exception
-                MessageBox.Show("Error while writing ShapeFieldValue" & Environment.NewLine & ex.Message.ToString)
+                MessageBox.Show("Error while writing ShapeFieldValue" & Environment.NewLine & ex.Message)
             End Try
         End Set
     End Property

@@ -86,7 +86,7 @@ Friend Module modXMLTools
 
         Catch ex As Exception
             ' Failures show a message box and return Nothing.
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
             Return Nothing
         End Try
     End Function
