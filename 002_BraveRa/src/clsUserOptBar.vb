@@ -103,8 +103,6 @@ Public Class clsUserOptBar
     End Property
 
     Private Sub DrawBottomLines()
-        Dim bmp As New Bitmap(Me.Width, Me.Height)
-        Dim g As Graphics = Graphics.FromImage(bmp)
         Dim p As New Pen(Color.Gray, 1)
         Dim cg As Graphics = CreateGraphics()
 
@@ -115,8 +113,6 @@ Public Class clsUserOptBar
         cg.DrawLine(p, 0, Me.Height - 1, Me.Width, Me.Height - 1)
         p.Dispose()
         cg.Dispose()
-        g.Dispose()
-        bmp.Dispose()
     End Sub
 
     Private Sub clsUserOptBar_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint

@@ -20,12 +20,8 @@ Public Class clsUserSeparatorLine
 	
 	Private Sub DrawBottomLines()
 		Dim grfCurrent As System.Drawing.Graphics
-		Dim picBuffer As System.Drawing.Bitmap
-		Dim grfBuffer As System.Drawing.Graphics
 		Dim penColor As System.Drawing.Pen
         With Me
-            picBuffer = New System.Drawing.Bitmap(.Width, .Height)
-            grfBuffer = System.Drawing.Graphics.FromImage(picBuffer)
             penColor = New System.Drawing.Pen(System.Drawing.Color.Gray, 1)
             ' A gray line at y=7 above a white line at y=8 gives the engraved look, centred in the
             ' default height of 15.
@@ -36,8 +32,6 @@ Public Class clsUserSeparatorLine
             grfCurrent.DrawLine(penColor, 0, 8, Me.Width, 8)
             penColor.Dispose()
             grfCurrent.Dispose()
-            grfBuffer.Dispose()
-            picBuffer.Dispose()
         End With
 	End Sub
 End Class
