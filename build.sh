@@ -10,10 +10,14 @@ packages=$(dotnet nuget locals global-packages -l | sed "s/^global-packages: //"
 runner=$(ls "$packages"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
-  out=$(mktemp -d)
-  # A fresh HOME gives each test assembly a fresh registry (HKCU) and user data folder.
-  # A fresh MONO_REGISTRY_PATH does the same for the machine hives (HKCR).
-  HOME=$out MONO_REGISTRY_PATH=$out/registry timeout 1800 xvfb-run -a mono "$runner" "$dll" -noshadow -xml "$out/result.xml" || true
+  for try in 1 2; do
+    out=$(mktemp -d)
+    # A fresh HOME gives each test assembly a fresh registry (HKCU) and user data folder.
+    # A fresh MONO_REGISTRY_PATH does the same for the machine hives (HKCR).
+    HOME=$out MONO_REGISTRY_PATH=$out/registry xvfb-run -a timeout -k 10 900 mono "$runner" "$dll" -noshadow -xml "$out/result.xml" || true
+    # Mono may abort in libgdiplus while unloading the tests' domain, before the results are written: run once more.
+    [ -f "$out/result.xml" ] && break
+  done
   p=$(grep -o 'passed="[0-9]*"' "$out/result.xml" | head -1 | grep -o '[0-9]*' || echo 0)
   f=$(grep -o 'failed="[0-9]*"' "$out/result.xml" | head -1 | grep -o '[0-9]*' || echo 1)
   passed=$((passed + ${p:-0})); failed=$((failed + ${f:-1}))
