@@ -530,8 +530,6 @@ Public Class clsWebExport
                     Zeilen.Add(strLine)
                 End If
             End While
-            srRead.Close()
-            srRead.Dispose()
         Catch ex As Exception
         Finally
             If srRead IsNot Nothing Then srRead.Dispose()

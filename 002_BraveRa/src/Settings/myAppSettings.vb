@@ -311,12 +311,8 @@ Public Class XmlSerialization
             Try
                 If x.CanDeserialize(xr) Then
                     mySet = x.Deserialize(xr)
-                    xr.Close()
-                    objStreamReader.Close()
                     Return mySet
                 Else
-                    xr.Close()
-                    objStreamReader.Close()
                     Return Nothing
                 End If
             Finally
