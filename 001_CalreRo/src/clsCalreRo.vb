@@ -260,7 +260,7 @@ Public Class clsCalreRo
             If iCounterForFiles = _BuildURLs.Count Then _blnAllFilesProceeded = True
             RaiseEvent BeforeDownloadFile(foundURL.BuildFileName)
 
-            If foundURL.blnShowSaveAs Then
+            If foundURL.blnShowSaveAs OrElse dresult = DialogResult.None Then
                 dialogSaveAs.DefaultExt = foundURL.BuildFileExtention
                 dialogSaveAs.FileName = foundURL.BuildFileName
                 dialogSaveAs.Filter = "Anwendung (*" & foundURL.BuildFileExtention & ")|*" & foundURL.BuildFileExtention

@@ -166,7 +166,7 @@ Friend Class clsShape
                         ' result is Nothing.
                         If i + 1 <= SearchOrder.Length - 1 Then
                             Dim strNextType As String = SearchOrder(i + 1).ToString
-                            Dim oNextShape As clsShape = RelatedFieldToType(strNextType).RelatedShape()
+                            Dim oNextShape As clsShape = RelatedShapeOfType(strNextType)
                             If oNextShape IsNot Nothing Then
                                 Return oNextShape.RelatedShapeOfType(strShapetype)
                             End If

@@ -306,7 +306,8 @@ Friend Class clsShapeFieldAutoTextbox
                                 strOrderField = NxmlSubNode.Attributes.GetNamedItem("field").Value
                             End If
                         Next
-                        Dim sl As New SortedList
+                        ' Equal sort values never compare as equal, so each shape keeps its entry.
+                        Dim sl As New SortedList(Comparer(Of Object).Create(Function(a, b) If(Comparer.Default.Compare(a, b) = 0, -1, Comparer.Default.Compare(a, b))))
                         Dim oShapetype As clsShapeType
                         Dim xmlSType As String
                         Dim strSortvalue As String
@@ -334,9 +335,8 @@ Friend Class clsShapeFieldAutoTextbox
                                         Else
                                             strSortvalue = oOneShape.colShapeFields.GetShapeField(strOrderField).Value
                                         End If
-                                        ' SortedList.Add throws on a duplicate key. A shape whose
-                                        ' sort value is already present, or that lacks the order
-                                        ' field, is skipped by the catch.
+                                        ' A shape that lacks the order field is skipped by the
+                                        ' catch.
                                         sl.Add(strSortvalue, oOneShape)
                                     Catch ex As Exception
 

@@ -316,8 +316,9 @@ Friend Class clsShapeFieldTextBox
                         Next
 
                         ' Keyed by each shape's orderby field value, so the items below come out
-                        ' in ascending key order, not page order.
-                        Dim colSelectedShapes As New SortedList
+                        ' in ascending key order, not page order. Equal values never compare as
+                        ' equal, so each shape keeps its entry.
+                        Dim colSelectedShapes As New SortedList(Comparer(Of Object).Create(Function(a, b) If(Comparer.Default.Compare(a, b) = 0, -1, Comparer.Default.Compare(a, b))))
 
                         Dim strShapeTypeName As String
                         Dim oSelectedShapeType As BraveRa.clsShapeType
@@ -334,10 +335,8 @@ Friend Class clsShapeFieldTextBox
                             For Each oOneShape As clsShape In Me.oShape.oPage.colShapes.Values
                                 If oOneShape.oShapetype Is oSelectedShapeType Then
                                     Try
-                                        ' SortedList throws on a duplicate or null key, so a shape
-                                        ' whose sort value is already taken is dropped by the
-                                        ' empty Catch. The same happens when the orderby field is
-                                        ' missing on that shape.
+                                        ' A shape that lacks the orderby field is dropped by the
+                                        ' empty Catch.
                                         colSelectedShapes.Add(oOneShape.colShapeFields.GetShapeField(strOrderByField).Value, oOneShape)
                                     Catch ex As Exception
                                         'Fehler => OrderBy ist bei Multilingual ungeklärt!!!

@@ -53,18 +53,21 @@ Public Class FieldEditorJobTests
 
     <Fact>
     Public Sub UpdateButtonWritesTheFunctionsOfThePageIntoTheAutoTextField()
-        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN", "FUN", "FUN"))
+        Dim oApp As clsApplication = StartWorking(NewDrawing(NewFolder(), "Master.vsdx", "REP", "MUN", "FUN", "FUN", "FUN"))
         Try
             Dim lst As List(Of clsShape) = Shapes(oApp)
             lst(1).colShapeFields.GetShapeField("Index").Value = "20"
             lst(1).colShapeFields.GetShapeField("Name").Value = "Fill"
             lst(2).colShapeFields.GetShapeField("Index").Value = "10"
             lst(2).colShapeFields.GetShapeField("Name").Value = "Drain"
+            ' The same function twice: both are listed.
+            lst(3).colShapeFields.GetShapeField("Index").Value = "10"
+            lst(3).colShapeFields.GetShapeField("Name").Value = "Drain"
             SelectShape(lst(0))
             Dim oContents As clsShapeFieldAutoTextbox = CType(lst(0).colShapeFields.GetShapeField("Contents"), clsShapeFieldAutoTextbox)
             CType(oContents.FieldControl.Controls.Find("btnUpdate", True)(0), Button).PerformClick()
 
-            Dim strExpected As String = "Funktionen:" & vbLf & "10" & vbTab & "Drain" & vbLf & "20" & vbTab & "Fill" & vbLf
+            Dim strExpected As String = "Funktionen:" & vbLf & "10" & vbTab & "Drain" & vbLf & "10" & vbTab & "Drain" & vbLf & "20" & vbTab & "Fill" & vbLf
             Assert.Equal(strExpected, oContents.FieldControl.Text.Replace(vbCr, ""))
             lst(0).oDoc.oVisioWin.DeselectAll()
             Assert.Contains(strExpected, StoredXml(lst(0)).Replace(vbCr, ""))

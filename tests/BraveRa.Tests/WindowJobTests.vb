@@ -188,7 +188,7 @@ Public Class WindowJobTests
         End Try
     End Sub
 
-    ''' <summary>G4: the open copy named REP... keeps the master pages only; the drawing itself stays whole and opens again.</summary>
+    ''' <summary>G4: the copy named REP... keeps the master pages only, open and saved; the drawing itself stays whole and opens again.</summary>
     <Fact>
     Public Sub RepCopyKeepsOnlyTheMasterPages()
         Dim strFolder As String = NewFolder()
@@ -208,6 +208,10 @@ Public Class WindowJobTests
             Assert.Equal(oMaster.Path, oCopy.Path)
             Assert.Equal(1, oCopy.Pages.Count)
             Assert.Equal(2, oMaster.Pages.Count)
+            ' The copy is saved without the pages as well.
+            Dim xml As New Xml.XmlDocument
+            xml.Load(Path.Combine(strFolder, "REPMaster.vsdx"))
+            Assert.Equal(1, xml.SelectNodes("/VisioDocument/Page").Count)
         Finally
             CloseAll(oApp)
         End Try

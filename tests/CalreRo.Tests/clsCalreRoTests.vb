@@ -117,8 +117,15 @@ Public Class clsCalreRoTests
         Assert.Equal({"Setup.msi", ".msi"}, {colURLs(0).BuildFileName, colURLs(0).BuildFileExtention})
     End Sub
 
-    <Fact>
-    Public Sub RunUpdate_DownloadsTheFilesIntoTheChosenFolder()
+    ' Without "showsaveas" on the first file, the folder is still asked for once.
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub RunUpdate_DownloadsTheFilesIntoTheChosenFolder(blnShowSaveAs As Boolean)
+        If Not blnShowSaveAs Then
+            Dim strVersionFile = Path.Combine(strServed, "x86", "currentversion.xml")
+            File.WriteAllText(strVersionFile, File.ReadAllText(strVersionFile).Replace(" showsaveas=""True""", ""))
+        End If
         Dim oCalreRo = NewCalreRo("4.0.0.0", intPort)
         Assert.True(oCalreRo.UpdatesAvailable())
         Using AnswerDialogs(True)
