@@ -12,7 +12,7 @@ passed=0; failed=0; display=99
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   for try in 1 2; do
     out=$(mktemp -d)
-    # Each run takes a display number of its own: an X server that was just stopped may still remove its socket.
+    # Each run takes a display number of its own, apart from those of the runs before it.
     display=$((display + 1))
     # A fresh HOME gives each test assembly a fresh registry (HKCU) and user data folder.
     # A fresh MONO_REGISTRY_PATH does the same for the machine hives (HKCR).

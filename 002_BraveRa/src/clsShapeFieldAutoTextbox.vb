@@ -307,7 +307,7 @@ Friend Class clsShapeFieldAutoTextbox
                             End If
                         Next
                         ' Equal sort values never compare as equal, so each shape keeps its entry.
-                        Dim sl As New SortedList(Comparer(Of Object).Create(Function(a, b) If(Comparer.Default.Compare(a, b) = 0, -1, Comparer.Default.Compare(a, b))))
+                        Dim sl As New SortedList(Comparer(Of Object).Create(Function(a, b) If(Comparer.Default.Compare(a, b) > 0, 1, -1)))
                         Dim oShapetype As clsShapeType
                         Dim xmlSType As String
                         Dim strSortvalue As String

@@ -318,7 +318,7 @@ Friend Class clsShapeFieldTextBox
                         ' Keyed by each shape's orderby field value, so the items below come out
                         ' in ascending key order, not page order. Equal values never compare as
                         ' equal, so each shape keeps its entry.
-                        Dim colSelectedShapes As New SortedList(Comparer(Of Object).Create(Function(a, b) If(Comparer.Default.Compare(a, b) = 0, -1, Comparer.Default.Compare(a, b))))
+                        Dim colSelectedShapes As New SortedList(Comparer(Of Object).Create(Function(a, b) If(Comparer.Default.Compare(a, b) > 0, 1, -1)))
 
                         Dim strShapeTypeName As String
                         Dim oSelectedShapeType As BraveRa.clsShapeType
